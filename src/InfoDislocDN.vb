@@ -1,0 +1,3 @@
+Public Structure InfoDislocDN
+    Dim Firma, SefFirma As String
+End Structure

@@ -1,0 +1,4 @@
+Public Structure OrarFunctionare
+    Dim Data As Date
+    Dim OraStart, OraSfarsit As TimeSpan
+End Structure

@@ -1,0 +1,4 @@
+Public Enum POIType
+    Circle
+    Polygonal
+End Enum

@@ -1,0 +1,19 @@
+Public Enum ReportType
+    FAZ = 1
+    FoaieDeParcursTip1 = 2
+    FoaieDeParcursTip2 = 3
+    RaportAlimentari = 4
+    RaportTimpFunctionare = 5
+    GraficViteza = 6
+    GraficElementeIO = 7
+    RaportVizitePDI = 8
+    RaportAlarme = 9
+    DateBrute = 10
+    RaportDrumuri = 11
+    RaportLucrari = 12
+    GraficStilCondus = 13
+    RaportLEA = 14
+    CentralizatorDN = 15
+    RaportFunctionareDN = 16
+    CondicaPrezenta = 17
+End Enum

@@ -1,0 +1,4 @@
+Public Structure TerminalDislocat
+    Dim Id_terminal As UInt32
+    Dim BazadeDislocare As String
+End Structure

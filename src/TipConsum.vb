@@ -1,0 +1,8 @@
+Public Enum TipConsum
+    Nimic
+    FMS
+    ANFL
+    DFL
+    FuelCounter
+    Normat
+End Enum

@@ -1,0 +1,6 @@
+Public Enum TipNivelCombustibil
+    Nimic
+    FMS
+    ANFL
+    DFL
+End Enum

@@ -1,0 +1,5 @@
+Public Enum TipOdometru
+    Nimic
+    FMS
+    GPSCounter
+End Enum

@@ -1,0 +1,4 @@
+Public Enum TipTimpFunctionare
+    Nimic
+    FMS
+End Enum

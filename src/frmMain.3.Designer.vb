@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BackWork As System.ComponentModel.BackgroundWorker
+    Friend WithEvents pgbRReports As System.Windows.Forms.ProgressBar
+    Friend WithEvents cmbOLoginServer As System.Windows.Forms.ComboBox
+    Friend WithEvents btnAPEditPOI As System.Windows.Forms.Button
+    Friend WithEvents btnAPDelPOI As System.Windows.Forms.Button
+    Friend WithEvents chkRUseFMSLLS As System.Windows.Forms.CheckBox
+    Friend WithEvents btnRSaveAsImage As System.Windows.Forms.Button
+    Friend WithEvents lblAEEvScadente As System.Windows.Forms.Label
+    Friend WithEvents clbAEEvScadente As System.Windows.Forms.CheckedListBox
+    Friend WithEvents txtAEKmScadent As System.Windows.Forms.TextBox
+    Friend WithEvents lblAEScadent As System.Windows.Forms.Label
+    Friend WithEvents btnAEDelEv As System.Windows.Forms.Button
+    Friend WithEvents btnAEAddEv As System.Windows.Forms.Button
+    Friend WithEvents lblAEKm1 As System.Windows.Forms.Label
+    Friend WithEvents lblAEKm2 As System.Windows.Forms.Label
+    Friend WithEvents lblAEInterval As System.Windows.Forms.Label
+    Friend WithEvents cmbAEKmInterval As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAEMesaj3 As System.Windows.Forms.Label
+    Friend WithEvents lblAEKm3 As System.Windows.Forms.Label
+    Friend WithEvents numAEAlertKMBefore As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ContextMenuAdminUser As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmiSelectAllTerm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiDeselectAllTerm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnAEDoneEv As System.Windows.Forms.Button
+    Friend WithEvents cmbAGShowGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAGShowGroup As System.Windows.Forms.Label
+    Friend WithEvents cmbAEShowGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAEShowGroup As System.Windows.Forms.Label
+    Friend WithEvents cmbAUShowGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAUShowGroup As System.Windows.Forms.Label
+    Friend WithEvents lblRShowGroup As System.Windows.Forms.Label
+    Friend WithEvents cmbRShowGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents lblHShowGroup As System.Windows.Forms.Label
+    Friend WithEvents cmbTShowGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents chkRIgnoraStareMotor As System.Windows.Forms.CheckBox
+    Friend WithEvents lblAULevelGrup As System.Windows.Forms.Label
+    Friend WithEvents chkRApplyFunction As System.Windows.Forms.CheckBox
+    Friend WithEvents btnAGAdvSet As System.Windows.Forms.Button
+    Friend WithEvents btnOOptiuniAvansate As System.Windows.Forms.Button
+    Friend WithEvents btnTRStart As System.Windows.Forms.Button
+    Friend WithEvents btnTRPlay As System.Windows.Forms.Button
+    Friend WithEvents btnTRFFwd As System.Windows.Forms.Button
+    Friend WithEvents btnTREnd As System.Windows.Forms.Button
+    Friend WithEvents trbRPoints As System.Windows.Forms.TrackBar
+    Friend WithEvents btnTRRew As System.Windows.Forms.Button
+    Friend WithEvents tmrHP As System.Windows.Forms.Timer
+    Friend WithEvents cmbAUShowUsersGroup As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnAUModifyUserVisTerm As System.Windows.Forms.Button
+    Friend WithEvents tsmiCreareTraseu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiSelectareGrup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOSuportRDC As System.Windows.Forms.Button
+    Friend WithEvents cmbAGTipNorma As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAGTipNorma As System.Windows.Forms.Label
+    Friend WithEvents lblAGConsumMediu As System.Windows.Forms.Label
+    Friend WithEvents numAGConsumMediu As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkRNormalizareFMS As System.Windows.Forms.CheckBox
+    Friend WithEvents grbROrdRapAgr As System.Windows.Forms.GroupBox
+    Friend WithEvents rbtROPdi As System.Windows.Forms.RadioButton
+    Friend WithEvents rbtROData As System.Windows.Forms.RadioButton
+    Friend WithEvents tsmiCTPuncte As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCTClicks As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiLocatie As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCalcDistTrack As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCalcDistLine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCautareAdresa As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCautareCoordonate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiRezolvareAdresa As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiStergereMarkerLocatie As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmbAPCategorii As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAPPCategorii As System.Windows.Forms.Label
+    Friend WithEvents lstAPPOIs As System.Windows.Forms.ListBox
+    Friend WithEvents lblRPOICat As System.Windows.Forms.Label
+    Friend WithEvents cmbRPDICat As System.Windows.Forms.ComboBox
+    Friend WithEvents tpgDrivers As System.Windows.Forms.TabPage
+    Friend WithEvents lsvADrivers As System.Windows.Forms.ListView
+    Friend WithEvents chNume As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chId As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btnADDelete As System.Windows.Forms.Button
+    Friend WithEvents btnADAdd As System.Windows.Forms.Button
+    Friend WithEvents chkRGrupat As System.Windows.Forms.CheckBox
+    Friend WithEvents tsmiCTTimpF As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrBucketT As System.Windows.Forms.Timer
+    Friend WithEvents lblAUFiltru As System.Windows.Forms.Label
+    Friend WithEvents txtAUFiltruT As System.Windows.Forms.TextBox
+    Friend WithEvents chkOShowPostCode As System.Windows.Forms.CheckBox
+    Friend WithEvents txtAPPFiltru As System.Windows.Forms.TextBox
+    Friend WithEvents lblAPPFiltru As System.Windows.Forms.Label
+    Friend WithEvents tmrPDIBucket As System.Windows.Forms.Timer
+    Friend WithEvents tsmiLinkGoogleStreetView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnTRStop As System.Windows.Forms.Button
+    Friend WithEvents tsmiPozKm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiPozKmDel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiPozKmMove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiAdaugaMarkerLocatie As System.Windows.Forms.ToolStripMenuItem
+End Class

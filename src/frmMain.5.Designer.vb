@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmiFortareMotorOprit As ToolStripMenuItem
+    Friend WithEvents txtAUFiltruU As TextBox
+    Friend WithEvents lblAUFiltruUser As Label
+    Friend WithEvents tmrBucketU As Timer
+    Friend WithEvents tsmiLinkWaze As ToolStripMenuItem
+    Friend WithEvents tsmiCTPuncteMachete As ToolStripMenuItem
+    Friend WithEvents chkAUDoarVizibile As CheckBox
+    Friend WithEvents tsmiLinkGoogleMapsRoute As ToolStripMenuItem
+    Friend WithEvents DescarcaPuncteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents tsmiCTCreareMacheta As ToolStripMenuItem
+    Friend WithEvents tsslblconnected As ToolStripStatusLabel
+    Friend WithEvents tsslblLat As ToolStripStatusLabel
+    Friend WithEvents tsslblLon As ToolStripStatusLabel
+    Friend WithEvents tsslblStatus As ToolStripStatusLabel
+    Friend WithEvents tspbReceivingData As ToolStripProgressBar
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents tsslblMod As ToolStripStatusLabel
+    Friend WithEvents tsmiComutareAfisareSugestii As ToolStripMenuItem
+    Friend WithEvents tsmiCopiereClipboardData As ToolStripMenuItem
+    Friend WithEvents tsmiDataTerm As ToolStripMenuItem
+    Friend WithEvents tsmiCTTraseuAnterior As ToolStripMenuItem
+    Friend WithEvents rbtTAutoMarkers As RadioButton
+    Friend WithEvents tsmiMemIDTerm As ToolStripMenuItem
+    Friend WithEvents tsmiMemImeiTerm As ToolStripMenuItem
+    Friend WithEvents tsmiLinkGoogleMapsPoint As ToolStripMenuItem
+    Friend WithEvents tsmiMemNumeTerm As ToolStripMenuItem
+    Friend WithEvents tmrGetLastPosition As Timer
+    Friend WithEvents rbtTNoMarkers As RadioButton
+    Friend WithEvents rbtT1InTMarkers As RadioButton
+    Friend WithEvents tmrGeneral As Timer
+    Friend WithEvents tsmiTempWebLink As ToolStripMenuItem
+    Friend WithEvents tsmiTempWebLinkNew As ToolStripMenuItem
+    Friend WithEvents tsmiTempWebLink1 As ToolStripMenuItem
+    Friend WithEvents tsmiTempWebLink2 As ToolStripMenuItem
+    Friend WithEvents tsmiTempWebLink3 As ToolStripMenuItem
+    Friend WithEvents tsmiTempWebLink4 As ToolStripMenuItem
+    Friend WithEvents tsmiTempWebLink5 As ToolStripMenuItem
+    Friend WithEvents tsmiSuspendTerm As ToolStripMenuItem
+    Friend WithEvents btnAGCodeUIT As Button
+    Friend WithEvents tsmiUITCodes As ToolStripMenuItem
+    Friend WithEvents tsmiAddUITCode As ToolStripMenuItem
+    Friend WithEvents tsmiDelAllUITCodes As ToolStripMenuItem
+    Friend WithEvents tsmiCTTraseuAnteriorInv As ToolStripMenuItem
+    Friend WithEvents btnAGSuportRDC As Button
+    Friend WithEvents numAGCapTank As NumericUpDown
+End Class

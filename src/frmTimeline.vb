@@ -1,0 +1,87 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports System.Drawing.Imaging
+
+Public Class frmTimeline
+
+    Public ExportName As String
+
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.Close()
+    End Sub
+
+    Private Sub btnClipboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClipboard.Click
+        ' Without the copy flag the image leaves the clipboard when the application exits.
+        Clipboard.SetDataObject(GetBitmap)
+    End Sub
+
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        Try
+            ' A cancelled dialog returns False and shows nothing; only IOException is caught here.
+            If SaveGraph(GetBitmap) Then
+                MessageBox.Show("Graficul a fost salvat cu succes.", "Salvare Grafic", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+
+        Catch ex As System.IO.IOException
+            MessageBox.Show("Eroare la salvarea graficului. Va rog reincercati." & Chr(13) + Chr(10) & "Daca problema persista va rog contactati administratorul.", "Eroare Salvare Grafic", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+
+    End Sub
+
+    Public Function SaveGraph(ByVal cBitmap As Bitmap) As Boolean
+        ' define the file dialog settings and display it.
+        Dim SaveFileDialog1 As New SaveFileDialog()
+        SaveFileDialog1.Title = "Salvare Grafic"
+        SaveFileDialog1.FileName = ExportName
+        SaveFileDialog1.Filter = "Bitmap (*.bmp)|*.bmp|JPEG (*.jpg)|*.jpg|PNG (*.png)|*.png|GIF (*.gif)|*.gif|TIFF (*.tif)|*.tif"
+        ' The index is 1-based, so 3 preselects PNG.
+        SaveFileDialog1.FilterIndex = 3
+        SaveFileDialog1.RestoreDirectory = True
+
+        ' if the user clicked OK then convert the image into the chosen format and save it.
+        If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            ' get the image format like jpg, gif, png.
+            Dim format As ImageFormat = ImageFormat.Bmp
+            ' Matching is case-sensitive: only a lowercase ending picks a format, and every other
+            ' name keeps the BMP default.
+            If SaveFileDialog1.FileName.EndsWith("jpg") Then
+                format = ImageFormat.Jpeg
+            ElseIf SaveFileDialog1.FileName.EndsWith("gif") Then
+                format = ImageFormat.Gif
+            ElseIf SaveFileDialog1.FileName.EndsWith("png") Then
+                format = ImageFormat.Png
+            ElseIf SaveFileDialog1.FileName.EndsWith("tif") Then
+                format = ImageFormat.Tiff
+            End If
+
+            ' save the screenshot.
+            cBitmap.Save(SaveFileDialog1.FileName, format)
+            Return True
+        Else
+            Return False
+        End If
+
+    End Function
+
+    Private Function GetBitmap() As Bitmap
+        ' get the location of the control.
+        Dim rect As Rectangle = SimpleTimeline1.Bounds
+
+        ' get the location of the control on the screen.
+        Dim pt As Point = SimpleTimeline1.PointToScreen(rect.Location)
+
+        ' create the bitmap image.
+        Dim cBitmap As New Bitmap(rect.Width, rect.Height)
+
+        ' take a screenshot.
+        Using g As Graphics = Graphics.FromImage(cBitmap)
+            ' PointToScreen adds the control's screen origin to rect.Location, so subtracting
+            ' Location leaves that origin. For example, at Location (10,5) over screen (300,200),
+            ' pt is (310,205) and the capture starts at (300,200).
+            g.CopyFromScreen(New Point(pt.X - SimpleTimeline1.Location.X, pt.Y - SimpleTimeline1.Location.Y), Point.Empty, rect.Size)
+        End Using
+
+        Return cBitmap
+    End Function
+
+End Class
