@@ -1,6 +1,6 @@
+Public Delegate Sub delSimple()
 Public Class frmAddUser
     Inherits System.Windows.Forms.Form
-    Public Delegate Sub delSimple()
     Public Reports As ULong
     Public UserId As UInteger
     Public TextChg As Boolean

@@ -106,7 +106,7 @@ Partial Public Class frmAdvOpt
     ''' <summary>
     ''' Runs only once the four interval fields are set. If any of them is Nothing, Contains throws.
     ''' </summary>
-    Private Sub frmAdvOpt_Load(sender As Object, e As EventArgs)
+    Private Sub frmAdvOpt_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Labels are filled here as well because Scroll fires only when the user moves a slider,
         ' not when Value is assigned in code.
         lblOATextAlphaPC.Text = "Opacitate Text:" & trbOATextAlphaPC.Value

@@ -179,7 +179,7 @@ Partial Public Class frmAdvOpt
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
-    Private Sub frmAdvOpt_Closed(sender As Object, e As EventArgs)
+    Private Sub frmAdvOpt_Closed(sender As Object, e As EventArgs) Handles Me.FormClosed
         frmMain.btnOOptiuniAvansate.Enabled = True
     End Sub
     Private Sub cmbOTMaxInt_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cmbOTMaxInt.Validating

@@ -76,7 +76,7 @@ Partial Public Class frmCodUIT
   ''' not opened here. With Connect Timeout=10, a failed open gives up after 10 seconds. Max Pool
   ''' Size caps the pooled connections for this connection string at 1500.
   ''' </summary>
-  Dim DBCon As MySqlConnection = New MySqlConnection("Server=db.example; " & "User " & "Id=db_user; " & "Password=YOUR_DB_PASSWORD; " & "Port=3306; " & "Database=gfm; " & "Max Pool Size=1500; " & "Connect Timeout=10; " & "SSL Mode=None")
+  Dim DBCon As MySqlConnection = New MySqlConnection("Server=" & frmMain.cmbOLoginServer.Text & "; " & "User " & "Id=db_user; " & "Password=YOUR_DB_PASSWORD; " & "Port=3306; " & "Database=gfm; " & "Max Pool Size=1500; " & "Connect Timeout=10; " & "SSL Mode=None")
 
   ''' <summary>
   ''' PointLatLng is a structure, so until it is assigned it holds latitude 0 and longitude 0, not

@@ -153,7 +153,7 @@ Partial Public Class frmGPSAdv
 
                 ' Each ReDim Preserve grows ExtraSave by one slot, and Cnt is the next free index.
                 ' Every later append continues from this Cnt.
-                For Each io In clbIO.CheckedItems
+                For Each io As Object In clbIO.CheckedItems
                     i = frmMain.GetIOElemId(io.ToString, itm)
                     ReDim Preserve itm.ExtraSave(Cnt)
                     itm.ExtraSave(Cnt) = i

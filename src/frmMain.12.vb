@@ -158,7 +158,7 @@ Partial Public Class frmMain
                 ' once all pauses are recorded.
                 TimeToAdd = 1
                 CTDataStart = tmpDate
-                tmpDate = ResetSec(CTLastDate.AddHours(1))
+                CTDataStop = ResetSec(CTLastDate.AddHours(1))
                 ' Enters route-creation mode. The menu item becomes the exit command, and the
                 ' other map tools are hidden while the route is being built.
                 tsmiCreareTraseu.Text = "Iesire Creare Traseu"
@@ -286,7 +286,7 @@ Partial Public Class frmMain
             Dim tmpDate = ResetSec(CTLastDate)
             TimeToAdd = 1
             CTDataStart = tmpDate
-            tmpDate = ResetSec(CTLastDate.AddHours(1))
+            CTDataStop = ResetSec(CTLastDate.AddHours(1))
             tsmiCreareTraseu.Text = "Iesire Creare Traseu"
             tsmiPOICircular.Visible = False
             tsmiPOIPoligonal.Visible = False
@@ -421,7 +421,7 @@ Partial Public Class frmMain
             Dim tmpDate = ResetSec(CTLastDate)
             TimeToAdd = 1
             CTDataStart = tmpDate
-            tmpDate = ResetSec(CTLastDate.AddHours(1))
+            CTDataStop = ResetSec(CTLastDate.AddHours(1))
             tsmiCreareTraseu.Text = "Iesire Creare Traseu"
             tsmiPOICircular.Visible = False
             tsmiPOIPoligonal.Visible = False
@@ -440,5 +440,99 @@ Partial Public Class frmMain
             SendError("tsmiCTTraseuAnteriorInv_Click", ex)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' While the caption reads "Iesire ...", ends route, template or working-time creation. The
+    ''' records go to frmSQLCommnads to be checked and sent; the points of a route go to TempCT.ini,
+    ''' those of a template to MacheteCT.ini under its [title]. Then the map menu is restored.
+    ''' </summary>
+    Private Sub tsmiCreareTraseu_Click(sender As Object, e As EventArgs) Handles tsmiCreareTraseu.Click
+        If Not tsmiCreareTraseu.Text.StartsWith("Iesire") Then Exit Sub
+        Try
+            Dim AD As String = GetFolderPath(SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\"
+            Dim Puncte As New List(Of String)
+            For Each m As GMapMarker In MapCalcOverlay.Markers
+                Puncte.Add(m.Position.Lat.ToString(CultureInfo.InvariantCulture) & ";" & m.Position.Lng.ToString(CultureInfo.InvariantCulture) & ";" & CInt(m.Tag))
+            Next
+            Dim sb As New System.Text.StringBuilder
+            If bolCTClicks Then
+                ' The last record was written one step before CTData.
+                sb = sbCreareTraseu.Replace("'aici'", "'" & CTData.AddMinutes(-TimeToAdd).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'")
+            ElseIf bolCTCreareMacheta Then
+                Dim Titlu As New frmInputBox("Introduceti titlul machetei", "Macheta Traseu", Nothing)
+                If Puncte.Count > 1 AndAlso Titlu.ShowDialog(Me) = DialogResult.OK Then File.AppendAllLines(AD & "MacheteCT.ini", {"[" & Titlu.txtInputText.Text & "]"}.Concat(Puncte))
+            ElseIf bolCTPuncte AndAlso CalcDistRoute IsNot Nothing Then
+                File.WriteAllLines(AD & "TempCT.ini", Puncte)
+                CTTerm = MyTerminalsList.Item(If(pnlRoute.Expand, cmbTTerminals, If(pnlReports.Expand, cmbRTerminals, cmbTHTerminals)).SelectedItem.ToString())
+                sb.AppendLine("#Traseu " & CTTerm.Name)
+                sb.AppendLine("DELETE FROM terminal_" & CTTerm.Id & "_data WHERE `date` >= '" & CTDataStart.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "' AND `date` <= '" & CTDataStop.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "';")
+                ' The window less the pauses is the driving time, shared out by distance. A record
+                ' is kept every 30 s, at each pause (engine off, then on) and at the end (off).
+                Dim MinPerKm As Double = ((CTDataStop - CTDataStart).TotalMinutes - TTotalPauza) / CalcDistRoute.Distance
+                Dim t As Date = CTDataStart, tRec As Date = CTDataStart
+                Dim Dist As Double = 0
+                Dim pts As List(Of PointLatLng) = CalcDistRoute.Points
+                For i As Integer = 0 To pts.Count - 1
+                    If i > 0 Then
+                        Dim d As Double = MainMap.MapProvider.Projection.GetDistance(pts(i - 1), pts(i))
+                        Dist += d : t = t.AddMinutes(d * MinPerKm)
+                    End If
+                    Dim Pauza As Single = 0
+                    If PauseIndex IsNot Nothing Then
+                        For Each P As CTPause In PauseIndex
+                            If P.Index = i Then Pauza += P.Pause
+                        Next
+                    End If
+                    If i = 0 OrElse i = pts.Count - 1 OrElse Pauza > 0 OrElse (t - tRec).TotalSeconds >= 30 Then
+                        sb.AppendLine(CTRow(t, pts(i), If(t > tRec, CInt(Dist * 60 / (t - tRec).TotalMinutes), 0), CInt(Dist * 1000), Bearing(pts(Math.Max(i - 1, 0)), pts(i)), True))
+                        Dist = 0 : tRec = t
+                    End If
+                    If Pauza > 0 OrElse i = pts.Count - 1 Then
+                        sb.AppendLine(CTRow(t.AddSeconds(1), pts(i), 0, 0, 0, False))
+                        t = t.AddMinutes(Pauza) : tRec = t
+                        If i < pts.Count - 1 Then sb.AppendLine(CTRow(t, pts(i), 0, 0, 0, True))
+                    End If
+                Next
+            ElseIf bolCTTimpF AndAlso Not tmpStart.IsEmpty Then
+                ' frmCurse collects the working intervals: engine on at each start, off at each end.
+                CTTerm = MyTerminalsList.Item(If(pnlRoute.Expand, cmbTTerminals, If(pnlReports.Expand, cmbRTerminals, cmbTHTerminals)).SelectedItem.ToString())
+                Dim Curse As New frmCurse
+                If Curse.ShowDialog(Me) = DialogResult.OK Then
+                    sb.AppendLine("#Timp functionare " & CTTerm.Name)
+                    For i As Integer = 0 To Curse.tlpTabel.RowCount - 1
+                        sb.AppendLine(CTRow(CType(Curse.tlpTabel.GetControlFromPosition(1, i), DateTimePicker).Value, MapCalcOverlay.Markers(tempMarkerIndex).Position, 0, 0, 0, True))
+                        sb.AppendLine(CTRow(CType(Curse.tlpTabel.GetControlFromPosition(2, i), DateTimePicker).Value, MapCalcOverlay.Markers(tempMarkerIndex).Position, 0, 0, 0, False))
+                    Next
+                End If
+            End If
+            If sb.Length > 0 Then
+                Dim frmSql As New frmSQLCommnads
+                frmSql.txtSQLCmd.Text = sb.ToString
+                frmSql.Show()
+            End If
+        Catch ex As Exception
+            SendError("tsmiCreareTraseu_Click", ex)
+        End Try
+        bolCTPuncte = False : bolCTClicks = False : bolCTTimpF = False : bolCTCreareMacheta = False : bolSuspendCalcDist = False
+        tsmiCreareTraseu.Text = "Creare Traseu"
+        tsmiCTPuncte.Visible = True : tsmiCTClicks.Visible = True : tsmiCTTimpF.Visible = True
+        If Not lblMapDist Is Nothing Then lblMapDist.Dispose() : lblMapDist = Nothing
+        tmpStart = Nothing
+        MapCalcOverlay.Routes.Clear() : MapCalcOverlay.Markers.Clear()
+        CalcDistPoints = Nothing : CalcDistRoute = Nothing : CalcDistMaker = Nothing
+        UpdateStatusBar()
+    End Sub
+
+    ''' <summary>
+    ''' One record of CTTerm at time t, with the engine on (moving) or off, in the layout the
+    ''' click-by-click route writes (frmMain.9.vb).
+    ''' </summary>
+    Private Function CTRow(ByVal t As Date, ByVal p As PointLatLng, ByVal Speed As Integer, ByVal Dist As Integer, ByVal Bear As Integer, ByVal Motor As Boolean) As String
+        Dim m As Integer = If(Motor, 1, 0)
+        Dim sio As String = If(CTTerm.Tip = TerminalsType.FM, "1:" & m & ";66:" & If(Motor, 28000, 13000) & ";199:" & Dist & ";240:" & m,
+                                "5:" & m & ";29:" & If(Motor, 28000, 13000) & ";77:" & Dist & ";173:" & m) & ";258:" & Bear & ";259:9"
+        Return "REPLACE INTO terminal_" & CTTerm.Id & "_data (`date`,lon,lat,speed,io) VALUES ('" & t.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'," &
+            p.Lng.ToString("F6", CultureInfo.InvariantCulture) & "," & p.Lat.ToString("F6", CultureInfo.InvariantCulture) & "," & Speed & ",'" & sio & "');"
+    End Function
 
 End Class

@@ -357,6 +357,10 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub cmbTTerminals_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbTTerminals.SelectedIndexChanged
+        btnTLoadData.Enabled = IsConnected AndAlso cmbTTerminals.SelectedIndex > -1
+    End Sub
+
     Private Sub tmrHP_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrHP.Tick
         Try
 

@@ -226,7 +226,7 @@ Partial Public Class frmMain
             If Not String.IsNullOrEmpty(txtAUFiltruU.Text) Then
                 lstAUUsers.BeginUpdate()
                 lstAUUsers.Items.Clear()
-                For Each User In MyUsersList
+                For Each User As UserAd In MyUsersList
                     ' Matching is a case-insensitive substring test on the user name.
                     If User.UserName.ToLower.Contains(txtAUFiltruU.Text.ToLower) Then
                         lstAUUsers.Items.Add(User.UserName)

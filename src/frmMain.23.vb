@@ -143,7 +143,7 @@ Partial Public Class frmMain
             retvalue.dgvRep.Rows(i).Cells("Data").Value = "Inceput"
             If Args.UseFMSLLS Then
                 totstart = GetFMSOdometru(ReportsRecords(0), Args.Terminal, extint)
-                If odotype <> TipOdometru.GPS OrElse (fcprintlastodo And ShowOdoIndexFAZ) Then
+                If odotype <> TipOdometru.Nimic OrElse (fcprintlastodo And ShowOdoIndexFAZ) Then
                     retvalue.dgvRep.Rows(i).Cells("IndexKm").Value = (totstart / 1000).ToString("F2")
                 End If
                 If constype <> TipConsum.Normat Then
@@ -156,7 +156,7 @@ Partial Public Class frmMain
                     retvalue.dgvRep.Rows(i).Cells("Consum").Value = strtmp
                     retvalue.dgvRep.Rows(i).Cells("Consum").Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                 End If
-                If fueltype <> TipNivelCombustibil.None AndAlso NormFuelLevelFlag Then
+                If fueltype <> TipNivelCombustibil.Nimic AndAlso NormFuelLevelFlag Then
                     LastLevel = GetFuelLevel(ReportsRecords(0), Args.Terminal)
                     retvalue.dgvRep.Rows(i).Cells("RestRez").Value = LastLevel.ToString("F2")
                     FillsList = GetRefuel(ReportsRecords, Args.Terminal)
@@ -199,7 +199,7 @@ Partial Public Class frmMain
                     i = retvalue.dgvRep.Rows.Add()
                     retvalue.dgvRep.Rows(i).Cells("Data").Value = crtday.Date.ToString("dd.MM.yyyy")
                     retvalue.dgvRep.Rows(i).Cells("Zi").Value = GetRomDayOfWeek(crtday.DayOfWeek).ToString
-                    If Args.UseFMSLLS AndAlso odotype <> TipOdometru.GPS Then
+                    If Args.UseFMSLLS AndAlso odotype <> TipOdometru.Nimic Then
                         curent = GetFMSDistance(ReportsRecords(rindex), ReportsRecords(j), Args.Terminal) / 1000
                     Else
                         ' GPS distance is corrected by IndCorOdo percent. For example, sum 125000
@@ -223,10 +223,10 @@ Partial Public Class frmMain
                     dopl = 0
                     If Args.UseFMSLLS Then
                         dopl = GetFuelLevel(ReportsRecords(j), Args.Terminal)
-                        If fueltype <> TipNivelCombustibil.None AndAlso NormFuelLevelFlag Then
+                        If fueltype <> TipNivelCombustibil.Nimic AndAlso NormFuelLevelFlag Then
                             retvalue.dgvRep.Rows(i).Cells("RestRez").Value = dopl.ToString("F2")
                             If FillsList IsNot Nothing Then
-                                For Each val In FillsList
+                                For Each val As FuelData In FillsList
                                     ' Fills and returns are matched to the day only by calendar
                                     ' date. Positive values are fills and negative values are
                                     ' returns.
@@ -351,7 +351,7 @@ Partial Public Class frmMain
             retvalue.dgvRep.Rows(i).Cells("Data").Value = "Total"
             retvalue.dgvRep.Rows(i).Cells("Km").Value = totaltracks.ToString("F2")
             If Args.UseFMSLLS Then
-                If odotype <> TipOdometru.GPS OrElse (fcprintlastodo And ShowOdoIndexFAZ) Then
+                If odotype <> TipOdometru.Nimic OrElse (fcprintlastodo And ShowOdoIndexFAZ) Then
                     retvalue.dgvRep.Rows(i).Cells("IndexKm").Value = (totaldist / 1000).ToString("F2")
                 End If
                 If totalfill Then retvalue.dgvRep.Rows(i).Cells("Alimentat").Value = totalfill.ToString("F2")

@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports GMap.NET
 
 Partial Public Class frmMain
     Inherits Form
@@ -379,6 +380,74 @@ Partial Public Class frmMain
         Return frm
     End Function
 
+    ''' <summary>
+    ''' One attendance row per employee and day: the first and the last record of that employee
+    ''' on that day. A GCP record carries the employee id as the value of its first IO element,
+    ''' and the records come in time order. Returns Nothing when no record carries an id.
+    ''' </summary>
+    Friend Function DataToRapCP(ByVal Records() As AVLRecord) As DataRaportCondica()
+        Dim Lista As New List(Of DataRaportCondica)
+        Try
+            For Each Rec As AVLRecord In Records
+                If Rec.IoElem Is Nothing OrElse Rec.IoElem.Length = 0 Then Continue For
+                Dim Rand As New DataRaportCondica With {.IdAngajat = Rec.IoElem(0).Value, .Data = Rec.DateTime.Date, .OraIntrare = Rec.DateTime.TimeOfDay}
+                Dim k As Integer = Lista.FindIndex(Function(d) d.IdAngajat = Rand.IdAngajat AndAlso d.Data = Rand.Data)
+                If k >= 0 Then Rand.OraIntrare = Lista(k).OraIntrare : Lista.RemoveAt(k) Else k = Lista.Count
+                Rand.OraIesire = Rec.DateTime.TimeOfDay
+                Lista.Insert(k, Rand)
+            Next
+        Catch ex As Exception
+            SendError("DataToRapCP", ex)
+        End Try
+        If Lista.Count = 0 Then Return Nothing
+        Return Lista.ToArray
+    End Function
+
+    ''' <summary>
+    ''' One row per stay inside a point of interest of category POICat ("<Toate>" takes every
+    ''' category, "<Nedefinit>" the points without one): entry and exit time, engine time inside
+    ''' and the fuel used there by the terminal's consumption source. Returns Nothing when there
+    ''' is no stay.
+    ''' </summary>
+    Friend Function DataToRapLucrari(ByVal Records() As AVLRecord, ByVal Terminal As TerminalInfoCL, ByVal POICat As String) As DataRaportLucrari()
+        Dim Lista As New List(Of DataRaportLucrari)
+        Try
+            Dim Viz As New DataRaportLucrari
+            Dim Start As Integer = -1
+            For i As Integer = 0 To Records.Length
+                Dim Nume As String = Nothing
+                If i < Records.Length Then
+                    Dim iPOIInfo As POIInfo = GetPOIInfo(New PointLatLng(Records(i).Lat, Records(i).Lon))
+                    If iPOIInfo IsNot Nothing AndAlso (POICat = "<Toate>" OrElse POICat = iPOIInfo.Category OrElse (POICat = "<Nedefinit>" And String.IsNullOrEmpty(iPOIInfo.Category))) Then Nume = iPOIInfo.Name
+                End If
+                ' The stay ends at the last record inside the point.
+                If Start >= 0 AndAlso Nume <> Viz.PDI Then
+                    Viz.OraIesire = Records(i - 1).DateTime.TimeOfDay
+                    For j As Integer = Start + 1 To i - 1
+                        If EngineRun(Terminal, Records(j - 1)) Then Viz.TimpFunctionare += Records(j).DateTime - Records(j - 1).DateTime
+                    Next
+                    Select Case GetConsumptionType(Terminal)
+                        Case TipConsum.FMS : Viz.Consum = GetFMSTotalFuelUsed(Records(Start), Records(i - 1), Terminal)
+                        Case TipConsum.FuelCounter : Viz.Consum = GetFCTotalFuelUsed(Start, i - 1, Terminal)
+                        Case TipConsum.ANFL, TipConsum.DFL : Viz.Consum = Math.Max(0, GetFuelLevel(Records(Start), Terminal) - GetFuelLevel(Records(i - 1), Terminal))
+                        Case TipConsum.Normat : If Terminal.TipNorma = 2 Then Viz.Consum = Viz.TimpFunctionare.TotalHours * Terminal.ConsumMediuNorm
+                    End Select
+                    Lista.Add(Viz)
+                    Start = -1
+                End If
+                If Start < 0 AndAlso Nume IsNot Nothing Then
+                    Start = i
+                    Viz = New DataRaportLucrari With {.Data = Records(i).DateTime, .PDI = Nume, .Pos = New PointLatLng(Records(i).Lat, Records(i).Lon), .OraIntrare = Records(i).DateTime.TimeOfDay}
+                End If
+            Next
+        Catch ex As Exception
+            SendError("DataToRapLucrari", ex)
+        End Try
+        If Lista.Count = 0 Then Return Nothing
+        Return Lista.ToArray
+    End Function
+
 #End Region
+
 
 End Class

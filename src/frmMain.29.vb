@@ -265,6 +265,35 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' Refills cmbRPDICat for the report type: the POI categories (as cmbAPCategorii holds them)
+    ''' for RaportVizitePDI and RaportLucrari, the terminal's IO element names for
+    ''' RaportTimpFunctionare. "<Implicit>" has no IO id, so CreateReport gives 0 for it and the
+    ''' engine-run element of the terminal is used.
+    ''' </summary>
+    Private Sub ReportsCatComboComplete(ByVal Terminal As TerminalInfoCL, ByVal RType As ReportType)
+        Try
+            Select Case RType
+                Case ReportType.RaportVizitePDI, ReportType.RaportLucrari
+                    cmbRPDICat.Items.Clear()
+                    For Each Item In cmbAPCategorii.Items
+                        cmbRPDICat.Items.Add(Item)
+                    Next
+                Case ReportType.RaportTimpFunctionare
+                    cmbRPDICat.Items.Clear()
+                    cmbRPDICat.Items.Add("<Implicit>")
+                    If Terminal.ExtraSave IsNot Nothing Then
+                        For Each IOId As UInt16 In Terminal.ExtraSave
+                            cmbRPDICat.Items.Add(GetIOElemName(IOId, Terminal))
+                        Next
+                    End If
+                    cmbRPDICat.SelectedIndex = 0
+            End Select
+        Catch ex As Exception
+            SendError("ReportsCatComboComplete", ex)
+        End Try
+    End Sub
+
     Public Sub PopulateReportIOList(ByVal Terminal As TerminalInfoCL)
         Try
             lstRIOElem.Items.Clear()

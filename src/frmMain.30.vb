@@ -239,7 +239,7 @@ Partial Public Class frmMain
     ''' <param name="Terminal">Terminalul</param>
     ''' <returns>Vectorul de alimentari daca au existat, Nothing in caz contrar</returns>
     ''' <remarks>Se elimina alimentarile la stationare, undeva pe la 30 min</remarks>
-    Private Function GetRefuel(ByVal Records() As AVLRecord, ByVal Terminal As TerminalInfoCL) As FuelData()
+    Friend Function GetRefuel(ByVal Records() As AVLRecord, ByVal Terminal As TerminalInfoCL) As FuelData()
         GetRefuel = Nothing
 
         ' Nothing is returned when NormFuelLevelFlag is off, when no jump passes the threshold, or
@@ -706,6 +706,90 @@ Partial Public Class frmMain
         End Try
 
         Return Work
+    End Function
+
+    ''' <summary>
+    ''' Engine sessions as GetWorkTimeDetail(Terminal, False) gives them, judged by the IO element
+    ''' chosen in cmbRPDICat. IoElemId 0 keeps the terminal's own engine-run element.
+    ''' </summary>
+    Friend Function GetWorkTimeDetailV2023(ByVal Terminal As TerminalInfoCL, ByVal IoElemId As UInt16) As TimpFunctionare()
+        If IoElemId <> 0 Then Terminal.EngineRun = IoElemId
+        Return GetWorkTimeDetail(Terminal, False)
+    End Function
+
+    ' The sources come from the IO elements set in frmGPSAdv. A fuel level element with a
+    ' function (a calibration of the raw reading) is taken as analog (ANFL), one without as a
+    ' digital LLS sensor (DFL). A consumption element on a terminal without odometer or engine
+    ' hours from the bus is taken as a flow meter (FuelCounter).
+    Private Function IsUsingFMS(ByVal Terminal As TerminalInfoCL) As Boolean
+        Return Terminal.Odometru <> 0 OrElse Terminal.TotalHours <> 0
+    End Function
+
+    Private Function IsUsingFuelCounter(ByVal Terminal As TerminalInfoCL) As Boolean
+        Return Terminal.TotalFuel <> 0 AndAlso Not IsUsingFMS(Terminal)
+    End Function
+
+    Private Function IsUsingLLS(ByVal Terminal As TerminalInfoCL) As Boolean
+        Return GetFuelLevelType(Terminal) = TipNivelCombustibil.DFL
+    End Function
+
+    Private Function IsUsingANFL(ByVal Terminal As TerminalInfoCL) As Boolean
+        Return GetFuelLevelType(Terminal) = TipNivelCombustibil.ANFL
+    End Function
+
+    Private Function GetOdometerType(ByVal Terminal As TerminalInfoCL) As TipOdometru
+        Return If(Terminal.Odometru = 0, TipOdometru.Nimic, TipOdometru.FMS)
+    End Function
+
+    Private Function GetFuelLevelType(ByVal Terminal As TerminalInfoCL) As TipNivelCombustibil
+        If Terminal.FuelLevel = 0 Then Return TipNivelCombustibil.Nimic
+        Return If(String.IsNullOrEmpty(GetIOElemFunction(Terminal.FuelLevel, Terminal.Id)), TipNivelCombustibil.DFL, TipNivelCombustibil.ANFL)
+    End Function
+
+    ' A norm set for the terminal comes first, then the consumption counter, then the tank level
+    ' (TipConsum.ANFL and DFL have the values of TipNivelCombustibil.ANFL and DFL).
+    Friend Function GetConsumptionType(ByVal Terminal As TerminalInfoCL) As TipConsum
+        If Terminal.TipNorma <> 0 Then Return TipConsum.Normat
+        If Terminal.TotalFuel <> 0 Then Return If(IsUsingFuelCounter(Terminal), TipConsum.FuelCounter, TipConsum.FMS)
+        Return CType(GetFuelLevelType(Terminal), TipConsum)
+    End Function
+
+    Private Function GetFunctionHourType(ByVal Terminal As TerminalInfoCL) As TipTimpFunctionare
+        Return If(Terminal.TotalHours = 0, TipTimpFunctionare.Nimic, TipTimpFunctionare.FMS)
+    End Function
+
+    ' The reading of an IO element after the element's function, as GetFMSOdometru applies it.
+    Private Function GetIOFuncValue(ByVal Record As AVLRecord, ByVal IOId As UShort, ByVal Terminal As TerminalInfoCL) As Double
+        Dim Function_Renamed As String = GetIOElemFunction(IOId, Terminal.Id)
+        If String.IsNullOrEmpty(Function_Renamed) Then Return Record.GetIOValue(IOId)
+        Return ApplyFunction(CDbl(Record.GetIOValue(IOId)), Function_Renamed, Record).Result
+    End Function
+
+    ' Litres between two readings of the bus counter, corrected by IndCorTotalFuel percent. As in
+    ' GetFMSDistance, a zero reading at either end gives 0.
+    Private Function GetFMSTotalFuelUsed(ByVal Start As AVLRecord, ByVal Sfarsit As AVLRecord, ByVal Terminal As TerminalInfoCL) As Single
+        Dim StartVal As Double = GetIOFuncValue(Start, Terminal.TotalFuel, Terminal)
+        Dim StopVal As Double = GetIOFuncValue(Sfarsit, Terminal.TotalFuel, Terminal)
+        If StartVal = 0 OrElse StopVal = 0 Then Return 0
+        Return Math.Max(0, StopVal - StartVal) * (100 + Terminal.IndCorTotalFuel) / 100
+    End Function
+
+    ' Litres from the flow meter between two indexes of ReportsRecords: the rises of its counter
+    ' are added up, so a counter that restarts from zero loses nothing.
+    Friend Function GetFCTotalFuelUsed(ByVal StartIndex As Integer, ByVal EndIndex As Integer, ByVal Terminal As TerminalInfoCL) As Single
+        Dim Total As Double
+        For i As Integer = StartIndex + 1 To EndIndex
+            Total += Math.Max(0, GetIOFuncValue(ReportsRecords(i), Terminal.TotalFuel, Terminal) - GetIOFuncValue(ReportsRecords(i - 1), Terminal.TotalFuel, Terminal))
+        Next
+        Return Total * (100 + Terminal.IndCorTotalFuel) / 100
+    End Function
+
+    ' Engine hours between two readings of the TotalHours element (in hours after its function).
+    Private Function GetFMSTotalHours(ByVal Start As AVLRecord, ByVal Sfarsit As AVLRecord, ByVal Terminal As TerminalInfoCL) As TimeSpan
+        Dim StartVal As Double = GetIOFuncValue(Start, Terminal.TotalHours, Terminal)
+        Dim StopVal As Double = GetIOFuncValue(Sfarsit, Terminal.TotalHours, Terminal)
+        If StartVal = 0 OrElse StopVal = 0 Then Return New TimeSpan(0)
+        Return TimeSpan.FromHours(Math.Max(0, StopVal - StartVal))
     End Function
 
 End Class

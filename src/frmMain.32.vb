@@ -539,7 +539,7 @@ Partial Public Class frmMain
     ''' Condenses records into trip segments that carry a corrected distance and stop points that
     ''' carry a duration, split at each midnight so no entry spans two days.
     ''' </summary>
-    Private Function DataToFP1(Records() As AVLRecord, Terminal As TerminalInfoCL) As FPPoint()
+    Friend Function DataToFP1(Records() As AVLRecord, Terminal As TerminalInfoCL) As FPPoint()
 
         DataToFP1 = Nothing
         Dim Result() As FPPoint = Nothing

@@ -12,7 +12,7 @@ Partial Public Class frmMain
     ''' same length. Records is modified in place along the way. An empty array throws at Records(0)
     ''' and the function returns Nothing.
     ''' </summary>
-    Private Function FuelLevelNormalize(ByVal Records As AVLRecord(), ByVal Terminal As TerminalInfoCL) As AVLRecord()
+    Private Function NormalizeFuelData(ByVal Records As AVLRecord(), ByVal Terminal As TerminalInfoCL) As AVLRecord()
         Dim r As AVLRecord()
         Dim FuelSum As Long
         Dim FuelCounts As UInt16
@@ -227,10 +227,11 @@ Partial Public Class frmMain
                 r(FS).SetIOValue(FLMax, CType(MaximOrd(FS), Int64))
             Next
             MaximOrd = Nothing
+            NormFuelLevelFlag = True
             Return r
 
         Catch ex As Exception
-            SendError("FuelLevelNormalize", ex)
+            SendError("NormalizeFuelData", ex)
         End Try
 
     End Function
@@ -240,7 +241,7 @@ Partial Public Class frmMain
     ''' one. A range for this terminal in NormDataCustArray takes precedence over a common range
     ''' matching Tip and the model bit.
     ''' </summary>
-    Private Function NormalizeDataAll(ByVal Records As AVLRecord(), ByVal Terminal As TerminalInfoCL) As AVLRecord()
+    Private Function NormalizeData(ByVal Records As AVLRecord(), ByVal Terminal As TerminalInfoCL) As AVLRecord()
         Dim Found As Boolean
         Dim MinVal As Int32
         Dim MaxVal As Int32
@@ -318,9 +319,10 @@ Partial Public Class frmMain
                     Next
                 End If
             Next
+            NormDataFlag = True
             Return Records
         Catch ex As Exception
-            SendError("NormalizeDataAll", ex)
+            SendError("NormalizeData", ex)
         End Try
 
     End Function

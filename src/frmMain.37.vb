@@ -37,7 +37,7 @@ Partial Public Class frmMain
             ' Start value for the time parses below; it is reused by both WorkingHours times.
             Dim tsval As New TimeSpan(0)
             Select Case linieimp(0)
-                Case " AutoUpdate"
+                Case "AutoUpdate"
                     ' Boolean.TryParse accepts "True"/"False" in any letter case; anything else
                     ' keeps the current value.
                     If Boolean.TryParse(linieimp(1), bval) Then
@@ -468,6 +468,28 @@ Partial Public Class frmMain
             ' previous value.
             SendError("MemSetting", ex)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reads Config.ini, written by SaveSettings, line by line through MemSetting.
+    ''' </summary>
+    Friend Sub ReadSettings()
+        Try
+            Dim filesettings As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\Config.ini"
+            If Not System.IO.File.Exists(filesettings) Then Exit Sub
+            For Each Line As String In System.IO.File.ReadAllLines(filesettings)
+                MemSetting(Line)
+            Next
+        Catch ex As Exception
+            SendError("ReadSettings", ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Applies a "SET|key=value" message from the server.
+    ''' </summary>
+    Private Sub SetSetting(ByVal message As String)
+        MemSetting(message.Substring(4))
     End Sub
 
 #End Region

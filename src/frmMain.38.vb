@@ -271,8 +271,24 @@ Partial Public Class frmMain
             reader.Close()
 
         Catch ex As Exception
-            SendError("SavePinPos", ex)
+            SendError("LoadPinPos", ex)
 
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes PinPos.ini from PinPosOverlay, one "tooltip|lng|lat|markerType" line per marker,
+    ''' the format LoadPinPos reads.
+    ''' </summary>
+    Public Sub SavePinPos()
+        Try
+            Dim Lines As New List(Of String)
+            For Each pos As GMarkerGoogle In PinPosOverlay.Markers
+                Lines.Add(pos.ToolTipText & "|" & pos.Position.Lng & "|" & pos.Position.Lat & "|" & CInt(pos.Type))
+            Next
+            File.WriteAllLines(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\PinPos.ini", Lines)
+        Catch ex As Exception
+            SendError("SavePinPos", ex)
         End Try
     End Sub
 
@@ -440,7 +456,7 @@ Partial Public Class frmMain
     ''' Returns the base of the first entry for the terminal. Returns Nothing when the list is
     ''' Nothing or has no entry for it.
     ''' </summary>
-    Private Function VerificaDislocare(IdTerminal As UInt32) As String
+    Friend Function VerificaDislocare(IdTerminal As UInt32) As String
         VerificaDislocare = Nothing
 
 

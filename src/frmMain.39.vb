@@ -404,7 +404,9 @@ Partial Public Class frmMain
         Dim principal = New System.Security.Principal.WindowsPrincipal(identity)
         admin = principal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator)
 
-        Dim LastVerNr As String = UpdateApp.LastUpdateVer("http://www.updates.example/update/" & appName & "/" & forTest)
+        ' GFM_UPDATE_URL points the update check at another server, e.g. a local one.
+        Dim UpdateURL As String = If(Environment.GetEnvironmentVariable("GFM_UPDATE_URL"), "http://www.updates.example/update/" & appName & "/" & forTest)
+        Dim LastVerNr As String = UpdateApp.LastUpdateVer(UpdateURL)
 
         If LastVerNr > My.Application.Info.Version.ToString Then
             'versiune noua
@@ -420,13 +422,13 @@ Partial Public Class frmMain
                               " si alegeti Ruleaza ca Administrator." & vbNewLine & "Doriti sa continuati acum?",
                               MsgBoxStyle.YesNo Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal,
                               "Actualizare Aplicatie") <> MsgBoxResult.No Then
-                        If UpdateApp.Update("http://www.updates.example/update/" & appName & "/" & forTest) Then
+                        If UpdateApp.Update(UpdateURL) Then
                             Process.Start(My.Application.Info.DirectoryPath & "\RenFiles.exe")
                             End
                         End If
                     End If
                 Else
-                    If UpdateApp.Update("http://www.updates.example/update/" & appName & "/" & forTest) Then
+                    If UpdateApp.Update(UpdateURL) Then
                         Process.Start(My.Application.Info.DirectoryPath & "\RenFiles.exe")
                         End
                     End If

@@ -194,7 +194,7 @@ Partial Public Class frmMain
         Clipboard.SetText(tsslblLat.Text + Microsoft.VisualBasic.ControlChars.Tab + tsslblLon.Text, TextDataFormat.Text)
     End Sub
 
-    Private Sub tsslblconnected_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsslblconnected.Click
+    Private Sub tsslblconnected_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsslblconnected.Click, tmrGetLastPosition.Tick
         SendMessage("GLP`~")
     End Sub
 
@@ -281,6 +281,87 @@ Partial Public Class frmMain
             lstAETerminals_SelectedIndexChanged(Nothing, Nothing)
         Catch ex As Exception
             SendError("cmbAEShowGroup_SelectedIndexChanged", ex)
+        End Try
+    End Sub
+
+    Private Sub clbAEEvScadente_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles clbAEEvScadente.ItemCheck
+        ' Runs after the tick has changed, so EvSModify reads the new state.
+        If clbAEEvScadente.Focused Then BeginInvoke(New MethodInvoker(AddressOf EvSModify))
+    End Sub
+
+    Private Sub btnAEAddEv_Click(sender As Object, e As EventArgs) Handles btnAEAddEv.Click
+        Try
+            Dim inputBox As New frmInputBox("Introduceti numele evenimentului (max. 45 car.)." & vbNewLine & "Dupa care setati km scadenti si intervalul.", "Nume Eveniment", "Nume Eveniment")
+            If inputBox.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            Dim Ev As EvScadente
+            Ev.Eveniment = inputBox.txtInputText.Text
+            If String.IsNullOrEmpty(Ev.Eveniment) OrElse Ev.Eveniment.Length > 45 OrElse ForbidChar(Ev.Eveniment) OrElse clbAEEvScadente.Items.Contains(Ev.Eveniment) Then
+                MessageBox.Show("Numele este invalid.", "Eroare", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
+            If EvScad Is Nothing Then EvScad = New List(Of EvScadente)
+            Dim Id As UInt32 = MyTerminalsList.Item(lstAETerminals.SelectedItem).Id
+            Dim IdEv As UInt32 = 1
+            Do While EvScad.Exists(Function(x) x.idTerm = Id AndAlso x.IdEv = IdEv)
+                IdEv += 1
+            Loop
+            Ev.idTerm = Id
+            Ev.IdEv = IdEv
+            Ev.KmExpira = Val(txtAEKmScadent.Text)
+            Ev.Interval = Val(cmbAEKmInterval.Text)
+            Ev.AlertMsg = True
+            EvScad.Add(Ev)
+            clbAEEvScadente.Items.Add(Ev.Eveniment, True)
+            clbAEEvScadente.SelectedItem = Ev.Eveniment
+            SendMessage("NEV|" & Id & "|" & IdEv & "|" & Ev.Eveniment & "|" & Ev.KmExpira & "|" & Ev.Interval & "|1`~")
+        Catch ex As Exception
+            SendError("btnAEAddEv_Click", ex)
+        End Try
+    End Sub
+
+    Private Sub btnAEDelEv_Click(sender As Object, e As EventArgs) Handles btnAEDelEv.Click
+        Try
+            If clbAEEvScadente.SelectedIndex = -1 Then Exit Sub
+            If MessageBox.Show("Doriti sa stergeti evenimentul?", "Stergere Eveniment", MessageBoxButtons.YesNo,
+                               MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                Dim i As Integer = GetEvSelIndex()
+                SendMessage("DEV|" & EvScad(i).idTerm & "|" & EvScad(i).IdEv & "`~")
+                EvScad.RemoveAt(i)
+                clbAEEvScadente.Items.Remove(clbAEEvScadente.SelectedItem)
+            End If
+        Catch ex As Exception
+            SendError("btnAEDelEv_Click", ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The event was done: the next one falls due one interval after this one.
+    ''' </summary>
+    Private Sub btnAEDoneEv_Click(sender As Object, e As EventArgs) Handles btnAEDoneEv.Click
+        txtAEKmScadent.Text = CStr(Val(txtAEKmScadent.Text) + Val(cmbAEKmInterval.Text))
+        EvSModify()
+    End Sub
+
+    Private Function GetEvSelIndex() As Integer
+        Dim Id As UInt32 = MyTerminalsList.Item(lstAETerminals.SelectedItem).Id
+        Return EvScad.FindIndex(Function(x) x.idTerm = Id AndAlso x.Eveniment = CStr(clbAEEvScadente.SelectedItem))
+    End Function
+
+    ''' <summary>
+    ''' Sends the due km, interval and alert tick of the selected event to the server and keeps
+    ''' them in EvScad.
+    ''' </summary>
+    Private Sub EvSModify()
+        Try
+            Dim i As Integer = GetEvSelIndex()
+            Dim Ev As EvScadente = EvScad(i)
+            Ev.KmExpira = Val(txtAEKmScadent.Text)
+            Ev.Interval = Val(cmbAEKmInterval.Text)
+            Ev.AlertMsg = clbAEEvScadente.GetItemChecked(clbAEEvScadente.SelectedIndex)
+            SendMessage("MEV|" & Ev.idTerm & "|" & Ev.IdEv & "|" & Ev.KmExpira & "|" & Ev.Interval & "|" & Ev.AlertMsg & "`~")
+            EvScad(i) = Ev
+        Catch ex As Exception
+            SendError("EvSModify", ex)
         End Try
     End Sub
 
@@ -444,6 +525,23 @@ Partial Public Class frmMain
         mDevice.CoduriUIT = Nothing
         MyTerminalsList.Item(mDevice.Id) = mDevice
         Dim sqlCmd As String = "UPDATE terminals SET uit_codes = NULL WHERE id = " & mDevice.Id & ";"
+        SendMessage("SQL|" + sqlCmd + "`~")
+    End Sub
+
+    ''' <summary>
+    ''' Adds the codes typed in frmUITCodes (";"-separated) to the terminal's UIT codes and sets its CUI.
+    ''' </summary>
+    Private Sub tsmiAddUITCode_Click(sender As Object, e As EventArgs) Handles tsmiAddUITCode.Click
+        Dim mDevice As TerminalInfoCL = MyTerminalsList.Item(tmpMarkerTerminalClick.IdTerminal)
+        Dim frm As New frmUITCodes
+        frm.txtCUI.Text = mDevice.CUI
+        If frm.ShowDialog(Me) <> DialogResult.OK OrElse ForbidChar(frm.txtUITCodes.Text & frm.txtCUI.Text) Then Exit Sub
+        Dim Coduri As String = frm.txtUITCodes.Text.Replace(" ", "")
+        If mDevice.CoduriUIT IsNot Nothing Then Coduri = String.Join(";", mDevice.CoduriUIT) & ";" & Coduri
+        mDevice.CoduriUIT = Coduri.Split(";"c)
+        mDevice.CUI = frm.txtCUI.Text.Trim
+        MyTerminalsList.Item(mDevice.Id) = mDevice
+        Dim sqlCmd As String = "UPDATE terminals SET uit_codes = '" & Coduri & "', cui = '" & mDevice.CUI & "' WHERE id = " & mDevice.Id & ";"
         SendMessage("SQL|" + sqlCmd + "`~")
     End Sub
 

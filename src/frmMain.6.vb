@@ -491,7 +491,7 @@ Partial Public Class frmMain
             If Version < My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor Then ShowWhatIsNew = True
             If ShowWhatIsNew Then
                 Dim frmWhatIsNew As New frmNewFeatures
-                frmNewFeatures.ShowDialog()
+                frmWhatIsNew.ShowDialog()
             End If
             'autoupdate on monday
             If Now.DayOfWeek = DayOfWeek.Monday AndAlso AutoUpdate Then CheckUpdate(False)

@@ -83,8 +83,8 @@ Partial Public Class frmReports
             Dim doc As New Document 'ratio 1/1.41
             ' PDF text uses the grid's font size, so the same point size picks both the text size
             ' and the width set below.
-            Dim fLine As Font = New Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, dgvRep.Font.Size, iTextSharp.text.Font.NORMAL, BaseColor.BLACK)
-            Dim fLineBold As Font = New Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, dgvRep.Font.Size, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+            Dim fLine As Font = New Font(iTextSharp.text.Font.TIMES_ROMAN, dgvRep.Font.Size, iTextSharp.text.Font.NORMAL, BaseColor.BLACK)
+            Dim fLineBold As Font = New Font(iTextSharp.text.Font.TIMES_ROMAN, dgvRep.Font.Size, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
             Dim NoOfColumns As Integer = 0
             For Each col As DataGridViewColumn In dgvRep.Columns
                 ' This filter must match the cell filter in the row loop. Each SetWidths array

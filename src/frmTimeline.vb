@@ -84,4 +84,24 @@ Public Class frmTimeline
         Return cBitmap
     End Function
 
+    Private Sub btnPrintPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintPreview.Click
+        Dim PrintPreview As New PrintPreviewDialog
+        PrintPreview.Document = GetPrintDocument()
+        PrintPreview.ShowDialog()
+    End Sub
+
+    Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+        Dim PrintDlg As New PrintDialog
+        PrintDlg.Document = GetPrintDocument()
+        If PrintDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then PrintDlg.Document.Print()
+    End Sub
+
+    ' The timeline image scaled to the margin width, as frmChart prints its chart.
+    Private Function GetPrintDocument() As Printing.PrintDocument
+        Dim img As Bitmap = GetBitmap()
+        Dim doc As New Printing.PrintDocument
+        AddHandler doc.PrintPage, Sub(s, ev) ev.Graphics.DrawImage(img, New Rectangle(ev.MarginBounds.X, ev.MarginBounds.Y, ev.MarginBounds.Width, CInt(img.Height * ev.MarginBounds.Width / img.Width)))
+        Return doc
+    End Function
+
 End Class

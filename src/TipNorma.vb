@@ -1,0 +1,5 @@
+Public Enum TipNorma As Byte
+    None = 0
+    PerKM = 1
+    PerOra = 2
+End Enum

@@ -1,0 +1,3 @@
+Public Class frmDriver
+
+End Class

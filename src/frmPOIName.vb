@@ -1,0 +1,3 @@
+Public Class frmPOIName
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frmPozKm
+
+End Class

@@ -1,0 +1,43 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports Xunit
+
+' The speed chart as frmMain builds it, then what frmChart does with it: the image and the legend highlight.
+Public Class ChartTests
+    <Fact>
+    Public Sub Speed_chart_has_a_series_per_day_and_draws_legend_highlight_and_image()
+        Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
+        GC.SuppressFinalize(f)
+        GetType(frmMain).GetField("_BackWork", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, New BackgroundWorker With {.WorkerReportsProgress = True})
+        ' Two days, 08:00-09:50 every 10 minutes.
+        Dim recs = Enumerable.Range(0, 24).Select(Function(i) New AVLRecord With {
+            .DateTime = New Date(2024, 3, 4 + i \ 12, 8, 0, 0).AddMinutes(10 * (i Mod 12)), .Speed = CUShort(20 + 5 * (i Mod 7))}).ToArray
+        GetType(frmMain).GetField("ReportsRecords", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, recs)
+        Dim args As New ArgsForReport With {.Terminal = New TerminalInfoCL With {.Id = 1, .Name = "B 01 GPS"},
+            .DataFrom = recs(0).DateTime, .DataTo = recs(23).DateTime, .SelItemLegend = 8 + 2}
+        Dim fc = CType(GetType(frmMain).GetMethod("MakeSpeedReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
+            {args, New BackgroundWorker, New DoWorkEventArgs(Nothing)}), frmChart)
+        Dim c = fc.Chart
+        Assert.Equal({"04-03-2024", "05-03-2024"}, c.Series.Select(Function(s) s.Name))
+        Assert.Equal(SeriesChartType.Polar, c.Series(1).ChartType)
+        Assert.Equal({"", "Data", "Total", "Max"}, c.Legends(0).CellColumns.Select(Function(k) k.HeaderText))
+
+        Dim png = Path.Combine(Path.GetTempPath(), "chart-test.png")
+        c.SaveImage(png, ChartImageFormat.Png)
+        Using b As New Bitmap(png)
+            Assert.Equal(c.Size, b.Size)
+            Assert.True(Enumerable.Range(0, b.Width).Select(Function(x) b.GetPixel(x, b.Height \ 2).ToArgb).Distinct.Count > 5)
+        End Using
+        File.Delete(png)
+
+        ' Over the second legend row frmChart's MouseMove handler thickens that day's line only.
+        Dim pt = (From y In Enumerable.Range(0, c.Height) From x In Enumerable.Range(0, c.Width)
+                  Let h = c.HitTest(x, y) Where h.ChartElementType = ChartElementType.LegendItem AndAlso h.Object.Name = "05-03-2024").First
+        GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c,
+            {New MouseEventArgs(MouseButtons.None, 0, pt.x, pt.y, 0)})
+        Assert.Equal({1, 3}, c.Series.Select(Function(s) s.BorderWidth))
+        fc.Dispose()
+    End Sub
+End Class
