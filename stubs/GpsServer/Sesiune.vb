@@ -61,6 +61,11 @@ Public Class Sesiune
         {"NDC", "REPLACE INTO documents VALUES (@p1, @p2, @p3, FLOOR(REPLACE(@p4, ',', '.')), @p5)"},
         {"MDC", "UPDATE documents SET data_exp = FLOOR(REPLACE(@p3, ',', '.')), alert = @p4 IN ('True', '1') WHERE id_term = @p1 AND id_doc = @p2"},
         {"DDC", "DELETE FROM documents WHERE id_term = @p1 AND id_doc = @p2"},
+        {"NEV", "REPLACE INTO scheduled_events VALUES (@p1, @p2, @p3, @p4, @p5, @p6)"},
+        {"MEV", "UPDATE scheduled_events SET km_expira = @p3, interval_km = @p4, alert = @p5 IN ('True', '1') WHERE id_term = @p1 AND id_ev = @p2"},
+        {"DEV", "DELETE FROM scheduled_events WHERE id_term = @p1 AND id_ev = @p2"},
+        {"ADL", "REPLACE INTO terminal_dislocari VALUES (@p1, @p2)"},
+        {"DDL", "DELETE FROM terminal_dislocari WHERE id_terminal = @p1"},
         {"MRD", "UPDATE messages SET read_at = NOW(), read_note = @p1 WHERE id_user = @uid AND read_at IS NULL ORDER BY id LIMIT 1"},
         {"SMA", "INSERT INTO messages (text) VALUES (@p1)"}}
 
