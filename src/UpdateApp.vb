@@ -57,6 +57,7 @@ Public Class UpdateApp
                         updateDir = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\"
                         FrmUpd.lblFileName.Text = "Descarcare " & ULF
                         FrmUpd.Refresh()
+                        Application.DoEvents()
                         Thread.Sleep(10)
                         'Denumim fisierul cu numarul de milisecunde pentru a fi unic
                         Dim TempFile As String = CInt(Now.TimeOfDay.TotalMilliseconds) & ".new"

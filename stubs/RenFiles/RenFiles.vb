@@ -3,7 +3,8 @@
 ' starts this one from its folder and ends. It moves each file into place and starts the program again.
 Module RenFiles
     Sub Main()
-        Dim appDir As String = AppDomain.CurrentDomain.BaseDirectory
+        ' The program starts it as "<folder>\RenFiles.exe"; under Mono only its path (MONO_IOMAP) gives that folder.
+        Dim appDir As String = Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly().Location)
         Dim updateDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "GPS Fleet Monitor")
         Dim updLog As String = Path.Combine(updateDir, "Update.log")
         ' The program ends right after starting this one: give it time to let go of its files.
