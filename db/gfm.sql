@@ -103,7 +103,7 @@ CREATE TABLE poi_circle (id INT UNSIGNED NOT NULL PRIMARY KEY, name VARCHAR(128)
 CREATE TABLE poi_poly (id INT UNSIGNED NOT NULL, nr_punct INT UNSIGNED NOT NULL, name VARCHAR(128) NOT NULL, lon DOUBLE NOT NULL,
   lat DOUBLE NOT NULL, category VARCHAR(64) NOT NULL DEFAULT '', `lock` TINYINT(1) NOT NULL DEFAULT 0, PRIMARY KEY (id, nr_punct));
 CREATE TABLE postcodes (id INT UNSIGNED NOT NULL AUTO_INCREMENT PRIMARY KEY, code VARCHAR(16) NOT NULL, lon DOUBLE NOT NULL,
-  lat DOUBLE NOT NULL, min_zoom TINYINT UNSIGNED NOT NULL DEFAULT 12, max_zoom TINYINT UNSIGNED NOT NULL DEFAULT 18, text_size TINYINT NOT NULL DEFAULT 0);
+  lat DOUBLE NOT NULL, min_zoom TINYINT UNSIGNED NOT NULL DEFAULT 12, max_zoom TINYINT UNSIGNED NOT NULL DEFAULT 18, text_size TINYINT NOT NULL DEFAULT 10);
 CREATE TABLE km_posts (id INT UNSIGNED NOT NULL AUTO_INCREMENT PRIMARY KEY, lon_enc INT UNSIGNED NOT NULL, lat_enc INT UNSIGNED NOT NULL,
   drum VARCHAR(32) NOT NULL, km SMALLINT UNSIGNED NOT NULL, judet VARCHAR(3) NOT NULL, tip_drum VARCHAR(2) NOT NULL, localitate VARCHAR(64) NOT NULL DEFAULT '');
 
@@ -134,7 +134,18 @@ INSERT INTO terminal_models VALUES (1, 'FM1100', 0), (2, 'FM4200', 1), (3, 'EC80
 INSERT INTO terminals (id, imei, name, tip, id_model, extra_save, grup, driver_name, driver_tel, engine_run, fuel_level, cap_tank, consum_mediu_norm, tip_norma, cui)
 VALUES (1, 356307042441013, 'B-01-GFM', 'FM', 1, '1;9;66;199;240;255;256;258;259', 'Transport', 'Ion Pop', '0722000001', 1, 9, 400, 30, 1, 'RO123456'),
        (2, 356307042441021, 'B-02-GFM', 'FM', 1, '1;9;66;199;240;255;256;258;259', 'Transport', 'Ana Dan', '0722000002', 1, 9, 400, 30, 1, 'RO123456');
-INSERT INTO users_terminals VALUES (1, 1), (1, 2);
+-- Records come every 5 minutes: a stop counts from 10 minutes; terminal 1 reports its driving style on IO 1 and 240.
+UPDATE terminals SET min_stand = 10;
+UPDATE terminals SET io_stil_c = '1;240' WHERE id = 1;
+-- The attendance register (CondicaPrezenta) asks for the records of terminal 'GCP': the clock-in device, not listed,
+-- whose records carry the employee id as their first IO value.
+INSERT INTO terminals (id, imei, name, grup, na) VALUES (3, 356307042441039, 'GCP', 'Transport', 1);
+INSERT INTO users_terminals VALUES (1, 1), (1, 2), (1, 3);
+CREATE TABLE terminal_3_data LIKE terminal_data_model;
+INSERT INTO terminal_3_data VALUES (UTC_DATE() - INTERVAL 1 DAY + INTERVAL 7 HOUR, 26.1025, 44.4268, 0, '1:1001'),
+  (UTC_DATE() - INTERVAL 1 DAY + INTERVAL 8 HOUR, 26.1025, 44.4268, 0, '1:1002'),
+  (UTC_DATE() - INTERVAL 1 DAY + INTERVAL 930 MINUTE, 26.1025, 44.4268, 0, '1:1001'),
+  (UTC_DATE() - INTERVAL 1 DAY + INTERVAL 16 HOUR, 26.1025, 44.4268, 0, '1:1002');
 CREATE TABLE terminal_1_data LIKE terminal_data_model;
 CREATE TABLE terminal_2_data LIKE terminal_data_model;
 -- Yesterday (UTC) every 5 min: parked at the depot until 06:00, drives east to the POI 'Client Alfa' (06:00-09:00), stops there
@@ -148,7 +159,7 @@ SELECT UTC_DATE() - INTERVAL 1 DAY + INTERVAL n MINUTE, 26.1025 + 0.3 * f, 44.42
   CONCAT('1:', IF(mv > 0 OR (n >= 600 AND n < 615), 1, 0), ';9:',
          CASE WHEN n < 360 THEN 300 WHEN n < 600 THEN 300 - ROUND(40 * f) WHEN n < 615 THEN 600 WHEN n < 795 THEN 560 + ROUND(40 * f) ELSE 520 END,
          ';66:', IF(mv > 0 OR (n >= 600 AND n < 615), 28000, 13000), ';199:', IF(mv > 0, 5000, 0), ';240:', IF(mv > 0, 1, 0),
-         ';255:', IF(n = 570, 1, 0), ';256:', IF(n = 570, 2, 0), ';258:', IF(mv = 1, 80, IF(mv = 2, 260, 0)), ';259:9')
+         IF(n = 570, ';255:1;256:2', ';256:0'), ';258:', IF(mv = 1, 80, IF(mv = 2, 260, 0)), ';259:9')
 FROM p;
 INSERT INTO terminal_2_data SELECT `date` + INTERVAL 30 MINUTE, lon + 0.05, lat - 0.1, speed, io FROM terminal_1_data;
 INSERT INTO terminals_norm_alim (id_term, `date`, val, tip) VALUES (1, UTC_DATE() - INTERVAL 1 DAY, 300, 'S'), (1, UTC_DATE() - INTERVAL 1 DAY, 300, 'A');

@@ -4,6 +4,8 @@ Partial Public Class frmCodUIT
 
     Private Sub frmCodUIT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
+            ' TerminalListDone fills the vehicles of the first instance only; one opened again after Iesire takes them here.
+            If cmbNrVeh.Items.Count = 0 Then cmbNrVeh.Items.AddRange(frmMain.MyTerminalsList.Cast(Of TerminalInfoCL).Select(Function(T) T.Name).ToArray)
             ' Only open codes (realizat = 0) on terminals assigned to the logged-in user are
             ' listed, newest transport date first. Appending "" turns a Nothing user into an empty
             ' string, so the @user parameter is always bound.

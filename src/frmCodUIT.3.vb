@@ -187,7 +187,11 @@ Partial Public Class frmCodUIT
                         ' that handler sets the state back to Normal.
                         statusUI = StareUI.Stergere
                         'Delete row
-                        dt.Rows(dgvUIT.CurrentCell.RowIndex).Delete()
+                        ' The row is taken from the view (sorted or filtered), and the current cell is cleared first
+                        ' so the grid does not show the row while it is being removed.
+                        Dim rowDel As DataRow = CType(dgvUIT.CurrentRow.DataBoundItem, DataRowView).Row
+                        dgvUIT.CurrentCell = Nothing
+                        rowDel.Delete()
                         If dgvUIT.RowCount > 0 Then
                             dgvUIT.Rows(0).Selected = True
                             dgvUIT.CurrentCell = dgvUIT.Rows(0).Cells(2)
@@ -352,10 +356,7 @@ Partial Public Class frmCodUIT
             ' dt changes the table only.
             If statusUI = StareUI.Stergere Then
                 cmdstr = "DELETE FROM uit_codes WHERE id = @id;"
-                ' The id is read before AcceptChanges so the DELETE has the key of the row being
-                ' removed.
                 Dim delId As Object = e.Row.Item(0)
-                dt.AcceptChanges()
 
                 DBCon.Open()
                 Dim cmds As MySqlCommand = New MySqlCommand(cmdstr, DBCon)

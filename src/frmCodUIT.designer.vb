@@ -1037,6 +1037,7 @@ Partial Class frmCodUIT
         '
         'Timer1
         '
+        Me.Timer1.Enabled = True
         Me.Timer1.Interval = 180000
         '
         'frmCodUIT

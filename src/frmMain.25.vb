@@ -509,6 +509,7 @@ Partial Public Class frmMain
             frmToAdd.dgvRep.Rows(Key).DefaultCellStyle.Font = Font
             frmToAdd.dgvRep.Rows(Key).Cells("Date").Value = "Data"
             frmToAdd.dgvRep.Rows(Key).Cells("Address").Value = "Adresa"
+            frmToAdd.dgvRep.Rows(Key).Cells("Alarm").Value = "Alarme"
 
             ' Pos is added after the header row exists, so that row gains an empty cell for it.
             frmToAdd.dgvRep.Columns.Add("Pos", "Pos")

@@ -111,7 +111,7 @@ Partial Public Class frmMain
 
                 ' The column name is compared with the numeric id, and the first match returns
                 ' True.
-                If Column.Name = id Then
+                If Column.Name = id.ToString Then
                     Found = True
                     Return Found
                 End If

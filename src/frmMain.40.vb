@@ -398,25 +398,25 @@ Partial Public Class frmMain
             Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
             SendMessage("SQL|" + sqlCmd + "`~")
             Dim added As Boolean = False
-            If Not added AndAlso Not tsmiTempWebLink1.Visible Then
+            If Not added AndAlso Not tsmiTempWebLink1.Available Then
                 tsmiTempWebLink1.Text = "Adauga la " + tokenText
                 tsmiTempWebLink1.ToolTipText = IIf(String.IsNullOrEmpty(descriere), tokenText, descriere)
                 tsmiTempWebLink1.Visible = True
                 added = True
             End If
-            If Not added AndAlso Not tsmiTempWebLink2.Visible Then
+            If Not added AndAlso Not tsmiTempWebLink2.Available Then
                 tsmiTempWebLink2.Text = "Adauga la " + tokenText
                 tsmiTempWebLink2.ToolTipText = IIf(String.IsNullOrEmpty(descriere), tokenText, descriere)
                 tsmiTempWebLink2.Visible = True
                 added = True
             End If
-            If Not added AndAlso Not tsmiTempWebLink3.Visible Then
+            If Not added AndAlso Not tsmiTempWebLink3.Available Then
                 tsmiTempWebLink3.Text = "Adauga la " + tokenText
                 tsmiTempWebLink3.ToolTipText = IIf(String.IsNullOrEmpty(descriere), tokenText, descriere)
                 tsmiTempWebLink3.Visible = True
                 added = True
             End If
-            If Not added AndAlso Not tsmiTempWebLink4.Visible Then
+            If Not added AndAlso Not tsmiTempWebLink4.Available Then
                 tsmiTempWebLink4.Text = "Adauga la " + tokenText
                 tsmiTempWebLink4.ToolTipText = IIf(String.IsNullOrEmpty(descriere), tokenText, descriere)
                 tsmiTempWebLink4.Visible = True

@@ -492,6 +492,7 @@ Partial Public Class frmMain
             If ShowWhatIsNew Then
                 Dim frmWhatIsNew As New frmNewFeatures
                 frmWhatIsNew.ShowDialog()
+                ShowWhatIsNew = False
             End If
             'autoupdate on monday
             If Now.DayOfWeek = DayOfWeek.Monday AndAlso AutoUpdate Then CheckUpdate(False)

@@ -1301,6 +1301,7 @@ Partial Class frmMain
         Me.txtAGGroup.Size = New System.Drawing.Size(180, 20)
         'cmbAGGroup
         Me.cmbAGGroup.Visible = False
+        Me.cmbAGGroup.AutoCompleteCustomSource.AddRange(New String() {"Transport"})
         Me.cmbAGGroup.Location = New System.Drawing.Point(100, 85)
         Me.cmbAGGroup.Name = "cmbAGGroup"
         Me.cmbAGGroup.Size = New System.Drawing.Size(180, 21)

@@ -52,6 +52,13 @@ Partial Public Class frmReports
 
     Private Sub frmReports_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
         Try
+            ' Mono inserts a cell that a report maker sets (Cells(name) = button cell) instead of
+            ' replacing it; the replaced cell is pushed past the last column and is dropped here.
+            For Each r As DataGridViewRow In dgvRep.Rows
+                While r.Cells.Count > dgvRep.Columns.Count
+                    r.Cells.RemoveAt(r.Cells.Count - 1)
+                End While
+            Next
             Me.dgvRep.AutoResizeColumns()
 
             If Not (TypeReport = ReportType.FoaieDeParcursTip1 Or TypeReport = ReportType.FoaieDeParcursTip2 Or TypeReport = ReportType.RaportDrumuri) Then

@@ -377,6 +377,9 @@ Partial Public Class frmReports
 
 
 
+                Case ReportType.DateBrute
+                    doc.SetPageSize(PageSize.A4.Rotate())
+                    pdfTable.TotalWidth = 770
             End Select
 
             ' Locking makes TotalWidth an absolute width in points instead of a percentage of the

@@ -85,7 +85,7 @@ Partial Public Class frmReports
                                 If cell.Value IsNot Nothing AndAlso cell.Value.ToString <> " " Then
                                     ' Bold is applied only when the row has its own default style
                                     ' whose font is bold; cell-level styles are ignored.
-                                    If row.HasDefaultCellStyle AndAlso row.DefaultCellStyle.Font.Bold Then
+                                    If row.HasDefaultCellStyle AndAlso row.DefaultCellStyle.Font IsNot Nothing AndAlso row.DefaultCellStyle.Font.Bold Then
                                         sb.Append("<b>")
                                         BoldVal = True
                                     End If

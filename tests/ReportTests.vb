@@ -117,4 +117,14 @@ Public Class ReportTests
         Assert.Equal(TipConsum.FuelCounter, f.GetConsumptionType(t))
         Assert.Equal(8.8F, f.GetFCTotalFuelUsed(0, 4, t), 3)
     End Sub
+
+    <Fact>
+    Public Sub Raw_data_finds_an_IO_column_by_its_id()
+        Dim g As New DataGridView
+        g.Columns.Add("Date", "Data")
+        g.Columns.Add("199", "Odometru")
+        Dim m = GetType(frmMain).GetMethod("ColumnExist", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Assert.True(CBool(m.Invoke(NewMain(), New Object() {199US, g})))
+        Assert.False(CBool(m.Invoke(NewMain(), New Object() {9US, g})))
+    End Sub
 End Class
