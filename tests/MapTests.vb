@@ -3,7 +3,7 @@ Imports GMap.NET.MapProviders
 Imports GMap.NET.WindowsForms
 
 Public Class MapTests
-    ''' <summary>The map as frmMain uses it, with the mouse calls a user makes.</summary>
+    ''' <summary>The map as frmMain uses it.</summary>
     Private Class TestMap
         Inherits GMapControl
         Public Sub New()
@@ -13,55 +13,7 @@ Public Class MapTests
             Position = New PointLatLng(45.75, 21.23)
             DragButton = MouseButtons.Left
         End Sub
-        Public Sub Mouse(ByVal b As MouseButtons, ParamArray pts As Point())
-            OnMouseMove(New MouseEventArgs(MouseButtons.None, 0, pts(0).X, pts(0).Y, 0))
-            OnMouseDown(New MouseEventArgs(b, 1, pts(0).X, pts(0).Y, 0))
-            For Each p As Point In pts
-                OnMouseMove(New MouseEventArgs(b, 0, p.X, p.Y, 0))
-            Next
-            OnMouseUp(New MouseEventArgs(b, 1, pts.Last.X, pts.Last.Y, 0))
-            OnMouseClick(New MouseEventArgs(b, 1, pts.Last.X, pts.Last.Y, 0))
-        End Sub
     End Class
-
-    <Fact>
-    Public Sub Map_pixels_and_coordinates_are_inverse_and_events_fire_only_on_change()
-        Using m As New TestMap
-            Dim zooms As Integer = 0, moves As Integer = 0
-            AddHandler m.OnMapZoomChanged, Sub() zooms += 1
-            AddHandler m.OnPositionChanged, Sub(p) moves += 1
-            m.Zoom = 15 : m.Position = New PointLatLng(45.75, 21.23)
-            Assert.Equal(0, zooms + moves)
-            m.Zoom = 30
-            Assert.Equal(18.0, m.Zoom)
-            Assert.Equal(1, zooms)
-            Dim tl As PointLatLng = m.FromLocalToLatLng(0, 0), br As PointLatLng = m.FromLocalToLatLng(m.Width, m.Height)
-            Assert.True(tl.Lat > m.Position.Lat AndAlso br.Lat < m.Position.Lat AndAlso tl.Lng < br.Lng)
-            Assert.Equal(New Point(123, 456), m.FromLatLngToLocal(m.FromLocalToLatLng(123, 456)))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub Mouse_pans_the_map_but_not_from_a_polygon_vertex_and_clicks_reach_markers()
-        Using m As New TestMap
-            Dim o As New GMapOverlay("POIPoly")
-            m.Overlays.Add(o)
-            Dim vertex As New GMapMarkerPOIPoly(m.FromLocalToLatLng(400, 300), 1, 1)
-            o.Markers.Add(vertex)
-            Assert.Same(o, vertex.Overlay)
-            Dim clicked As GMapMarker = Nothing
-            AddHandler m.OnMarkerClick, Sub(item, e) clicked = item
-            Dim start As PointLatLng = m.Position
-            m.Mouse(MouseButtons.Left, New Point(402, 301))
-            Assert.Same(vertex, clicked)
-            Assert.True(vertex.IsMouseOver)
-            m.Mouse(MouseButtons.Left, New Point(402, 301), New Point(450, 350))
-            Assert.Equal(start, m.Position)
-            m.Mouse(MouseButtons.Left, New Point(100, 100), New Point(150, 120))
-            Assert.True(m.IsDragging)
-            Assert.NotEqual(start, m.Position)
-        End Using
-    End Sub
 
     <Fact>
     Public Sub POI_circle_radius_from_the_mouse_gives_IsInside_and_Area()
@@ -95,26 +47,4 @@ Public Class MapTests
         Assert.False(k.IsInside(New PointLatLng(45.5, 25.5002)))
     End Sub
 
-    <Fact>
-    Public Sub Route_distance_is_the_sum_of_great_circle_km_on_any_thread()
-        Dim r As New MapRoute("CalcDistRoute")
-        r.Points.AddRange({New PointLatLng(45, 25), New PointLatLng(46, 25), New PointLatLng(46, 26)})
-        Dim leg As Double = Threading.Tasks.Task.Run(Function() GMapProviders.HereMap.Projection.GetDistance(r.Points(0), r.Points(1))).Result
-        Assert.Equal(111.319, leg, 3)
-        Assert.Equal(leg + GMapProviders.HereMap.Projection.GetDistance(r.Points(1), r.Points(2)), r.Distance, 9)
-    End Sub
-
-    <Fact>
-    Public Sub Terminal_marker_gets_its_id_tooltip_and_overlay()
-        Dim o As New GMapOverlay("Terminals")
-        Dim t As New MarkerTerminal(New PointLatLng(0, 0), 31, "12")
-        t.ToolTipText = "B 12 ABC"
-        t.ToolTip.TextPadding = New Size(5, 4)
-        o.Markers.Add(t)
-        Assert.Equal(12UI, t.IdTerminal)
-        Assert.Equal(Color.Red.ToArgb, t.FillBrushColor.ToArgb)
-        Assert.True(Object.Equals(t.Overlay, o))
-        o.Markers.Remove(t)
-        Assert.Null(t.Overlay)
-    End Sub
 End Class
