@@ -111,6 +111,18 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Return New Pen(c, w) With {.DashStyle = If(d = ChartDashStyle.Dash, DashStyle.Dash, DashStyle.Solid)}
         End Function
 
+        ' The shadow shifted by d, then r filled with each colour in turn.
+        Private Shared Sub Umbra(g As Graphics, r As RectangleF, d As Integer, ParamArray culori As Color())
+            Using b As New SolidBrush(Color.FromArgb(64, Color.Black))
+                g.FillRectangle(b, r.X + d, r.Y + d, r.Width, r.Height)
+            End Using
+            For Each c In culori
+                Using b As New SolidBrush(c)
+                    g.FillRectangle(b, r)
+                End Using
+            Next
+        End Sub
+
         Private Function DeseneazaTitlu(g As Graphics, t As Title, r As RectangleF) As RectangleF
             Dim sz = g.MeasureString(t.Text, t.Font)
             Dim x = r.X + (r.Width - sz.Width) / 2
@@ -134,13 +146,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim lat = col.Select(Function(c) If(c.ColumnType = LegendCellColumnType.SeriesSymbol, 30,
                 serii.Select(Function(s) g.MeasureString(Celula(c.Text, s), Font).Width).Concat({g.MeasureString(c.HeaderText, Font).Width}).Max + 8)).ToList
             Dim lr As New RectangleF(r.Right - lat.Sum - 4, r.Y + 4, lat.Sum, rh * (serii.Count + If(antet, 1, 0)))
-            Using b As New SolidBrush(Color.FromArgb(64, Color.Black))
-                g.FillRectangle(b, lr.X + l.ShadowOffset, lr.Y + l.ShadowOffset, lr.Width, lr.Height)
-            End Using
-            g.FillRectangle(Brushes.White, lr)
-            Using b As New SolidBrush(l.BackColor)
-                g.FillRectangle(b, lr)
-            End Using
+            Umbra(g, lr, l.ShadowOffset, Color.White, l.BackColor)
             Dim x = lr.X, y = lr.Y
             If antet Then
                 For j = 0 To col.Count - 1
@@ -253,13 +259,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim pr As New RectangleF(r.X + lw + 10, r.Y + fh, r.Width - lw - 20, r.Height - fh - 12 - If(vertical, xw, fh))
             Dim X = Function(v As Double) CSng(pr.X + (v - sx(0)) / (sx(1) - sx(0)) * pr.Width)
             Dim Y = Function(v As Double) CSng(pr.Bottom - (v - sy(0)) / (sy(1) - sy(0)) * pr.Height)
-            Using b As New SolidBrush(Color.FromArgb(64, Color.Black))
-                g.FillRectangle(b, pr.X + a.ShadowOffset, pr.Y + a.ShadowOffset, pr.Width, pr.Height)
-            End Using
-            g.FillRectangle(Brushes.White, pr)
-            Using b As New SolidBrush(a.BackColor)
-                g.FillRectangle(b, pr)
-            End Using
+            Umbra(g, pr, a.ShadowOffset, Color.White, a.BackColor)
             For Each k In etx
                 If a.AxisX.MajorGrid.Enabled Then g.DrawLine(grilaX, X(k.Key), pr.Y, X(k.Key), pr.Bottom)
                 Dim sz = g.MeasureString(k.Value, Font)
@@ -281,12 +281,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                         Dim bx = X(p.XValue) - lb * coloane.Count / 2 + lb * coloane.IndexOf(s)
                         Dim y0 = Y(Math.Max(sy(0), 0)), y1 = Y(p.YValues(0))
                         Dim bar As New RectangleF(bx, Math.Min(y0, y1), lb, Math.Abs(y1 - y0))
-                        Using b As New SolidBrush(Color.FromArgb(64, Color.Black))
-                            g.FillRectangle(b, bar.X + s.ShadowOffset, bar.Y + s.ShadowOffset, bar.Width, bar.Height)
-                        End Using
-                        Using b As New SolidBrush(Culoare(s))
-                            g.FillRectangle(b, bar)
-                        End Using
+                        Umbra(g, bar, s.ShadowOffset, Culoare(s))
                         g.DrawString(p.Label, Font, Brushes.Black, bx + (lb - g.MeasureString(p.Label, Font).Width) / 2, bar.Y - fh)
                     Next
                 ElseIf s.Points.Count > 1 Then

@@ -109,7 +109,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public Class Series
         Inherits ChartNamedElement
-        Private ReadOnly Atribute As New Dictionary(Of String, String)
         Public ReadOnly Property Points As New DataPointCollection With {.Serie = Me}
         Public Property ChartArea As String = ""
         Public Property Legend As String = ""
@@ -119,26 +118,19 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property ShadowOffset As Integer
         Public Property IsXValueIndexed As Boolean
 
-        ' Custom attributes such as "PolarDrawingStyle".
-        Default Public Property Item(name As String) As String
-            Get
-                Return Atribute(name)
-            End Get
+        ' Custom attributes such as "PolarDrawingStyle": the drawing does not use them.
+        Default Public WriteOnly Property Item(name As String) As String
             Set(value As String)
-                Atribute(name) = value
             End Set
         End Property
     End Class
 
     Public Class DataPoint
         Public Property XValue As Double
-        Public Property YValues As Double() = {0}
+        Public Property YValues As Double()
         Public Property Label As String = ""
         Public Property ToolTip As String = ""
         Public Property AxisLabel As String = ""
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(xValue As Double, yValue As Double)
             Me.XValue = xValue

@@ -90,17 +90,13 @@ Namespace GMap.NET
         OK = 1
     End Enum
 
-    ''' <summary>Only the ordinals the program's MyLanguageType uses.</summary>
+    ''' <summary>Set from the program's MyLanguageType (English = 8); nothing reads it.</summary>
     Public Enum LanguageType
         English = 8
-        Italian = 23
-        Romanian = 41
     End Enum
 
     Public Enum AccessMode
-        ServerOnly
         ServerAndCache
-        CacheOnly
     End Enum
 
     Public Class GMaps

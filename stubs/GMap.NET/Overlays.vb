@@ -76,16 +76,17 @@ Namespace GMap.NET.WindowsForms
         End Sub
         ''' <summary>Draws polygons, routes, markers, then the tooltips, in that order.</summary>
         Friend Sub Render(ByVal g As Graphics)
+            Dim px = Function(r As MapRoute) r.Points.Select(Function(x) MyControl.FromLatLngToLocal(x)).ToArray
             For Each p As GMapPolygon In Polygons
                 If p.IsVisible AndAlso p.Points.Count > 1 Then
-                    Dim pts As Point() = p.Points.Select(Function(x) MyControl.FromLatLngToLocal(x)).ToArray
+                    Dim pts As Point() = px(p)
                     If p.Fill IsNot Nothing Then g.FillPolygon(p.Fill, pts)
                     If p.Stroke IsNot Nothing Then g.DrawPolygon(p.Stroke, pts)
                 End If
             Next
             For Each r As GMapRoute In Routes
                 If r.IsVisible AndAlso r.Points.Count > 1 AndAlso r.Stroke IsNot Nothing Then
-                    g.DrawLines(r.Stroke, r.Points.Select(Function(x) MyControl.FromLatLngToLocal(x)).ToArray)
+                    g.DrawLines(r.Stroke, px(r))
                 End If
             Next
             For Each m As GMapMarker In Markers
