@@ -60,6 +60,10 @@ Partial Public Class frmReports
                 End While
             Next
             Me.dgvRep.AutoResizeColumns()
+            ' Mono makes a menu's window as soon as the menu is built, here on the report maker's
+            ' thread, whose windows are never painted; the menu is built again on this thread.
+            ContextMenuReports = New ContextMenuStrip(components) : ContextMenuReports.Items.AddRange(dgvRep.ContextMenuStrip.Items.Cast(Of ToolStripItem).ToArray)
+            dgvRep.ContextMenuStrip = ContextMenuReports
 
             If Not (TypeReport = ReportType.FoaieDeParcursTip1 Or TypeReport = ReportType.FoaieDeParcursTip2 Or TypeReport = ReportType.RaportDrumuri) Then
                 btnDelTrip.Visible = False
