@@ -61,9 +61,13 @@ Partial Public Class frmReports
             Next
             Me.dgvRep.AutoResizeColumns()
             ' Mono makes a menu's window as soon as the menu is built, here on the report maker's
-            ' thread, whose windows are never painted; the menu is built again on this thread.
+            ' thread, whose windows are never painted; the menu and its sub-menus are built again on
+            ' this thread. Mono leaves a moved item in its old menu too, so the old sub-menu is emptied.
             ContextMenuReports = New ContextMenuStrip(components) : ContextMenuReports.Items.AddRange(dgvRep.ContextMenuStrip.Items.Cast(Of ToolStripItem).ToArray)
             dgvRep.ContextMenuStrip = ContextMenuReports
+            For Each mi As ToolStripMenuItem In ContextMenuReports.Items.OfType(Of ToolStripMenuItem).Where(Function(m) m.HasDropDownItems).ToArray
+                Dim its As ToolStripItem() = mi.DropDownItems.Cast(Of ToolStripItem).ToArray : mi.DropDownItems.Clear() : mi.DropDown = New ToolStripDropDownMenu : mi.DropDownItems.AddRange(its)
+            Next
 
             If Not (TypeReport = ReportType.FoaieDeParcursTip1 Or TypeReport = ReportType.FoaieDeParcursTip2 Or TypeReport = ReportType.RaportDrumuri) Then
                 btnDelTrip.Visible = False
