@@ -81,7 +81,7 @@ CREATE TABLE terminals_norm_alim (
   id_term INT UNSIGNED NOT NULL, `date` DATE NOT NULL, val DECIMAL(10,2) NOT NULL, tip CHAR(1) NOT NULL  -- S stock, A added, R returned
 );
 CREATE TABLE terminal_dislocari (id_terminal INT UNSIGNED NOT NULL PRIMARY KEY, baza VARCHAR(64) NOT NULL);
-CREATE TABLE tokens (token VARCHAR(32) NOT NULL PRIMARY KEY, id_terminal INT UNSIGNED NOT NULL, data_limit DATE NOT NULL);
+CREATE TABLE tokens (token VARCHAR(32) NOT NULL, id_terminal INT UNSIGNED NOT NULL, data_limit DATE NOT NULL, PRIMARY KEY (token, id_terminal));
 
 CREATE TABLE io_common (                                -- lang: MyLanguageType (41 ro, 8 en, 23 it)
   tip VARCHAR(3) NOT NULL, id SMALLINT UNSIGNED NOT NULL, lang TINYINT UNSIGNED NOT NULL DEFAULT 8,

@@ -8,10 +8,15 @@ Partial Public Class frmAdvOpt
     ''' </summary>
     Private Sub btnOAplly_Click(sender As System.Object, e As System.EventArgs) Handles btnOAplly.Click
         With frmMain
-            .Server = cmbOCLoginServer.SelectedItem
+            .Server = cmbOCLoginServer.Text
             .Port = txtOCPort.Text
             .RemeberPass = chkOCRemeberPass.Checked
             .Autologin = chkOCAutoLogin.Checked
+            ' Login and SaveSettings read the panel Optiuni controls, so they get the four values too.
+            .cmbOLoginServer.Text = .Server
+            .txtOPort.Text = txtOCPort.Text
+            .chkORemeberPass.Checked = .RemeberPass
+            .chkOAutoLogin.Checked = .Autologin
             .AutoUpdate = chkOCAutoUpdate.Checked
             .ShowAlerts = chkCShowAlert.Checked
             .MinZoom = numOAMinZoom.Value
@@ -71,6 +76,10 @@ Partial Public Class frmAdvOpt
             .POITransparency = trbOPPOIAlpha.Value
             .POIToEditLineWidth = numOPPOIEditLineSize.Value
             .POIToEditLineColor = Color.FromName(cmbOPPOIEditLineColor.SelectedItem.ToString)
+            .ShowPOIonMap = chkOPShowPOIonMap.Checked
+            .chkOShowPOIonMap.Checked = .ShowPOIonMap
+            .FillPOI = chkOPFillPOI.Checked
+            .chkOFillPOI.Checked = .FillPOI
             .POICalcArea = chkOPShowArea.Checked
             ' Taken from the combo's Text rather than SelectedItem, so typed text is accepted as
             ' well.
@@ -277,15 +286,15 @@ Partial Public Class frmAdvOpt
         ' A server not listed here leaves the port text unchanged. The port box stays editable for
         ' such servers.
         Select Case cmbOCLoginServer.Text
-            Case "node1.telemetry.example"
+            Case "srv1.tracking.example"
                 txtOCPort.Text = "1501"
-            Case "node2.telemetry.example"
+            Case "srv2.tracking.example"
                 txtOCPort.Text = "2501"
-            Case "node3.telemetry.example"
+            Case "srv3.tracking.example"
                 txtOCPort.Text = "3501"
-            Case "node4.telemetry.example"
+            Case "srv4.tracking.example"
                 txtOCPort.Text = "4501"
-            Case "node5.telemetry.example"
+            Case "srv5.tracking.example"
                 txtOCPort.Text = "5501"
         End Select
     End Sub

@@ -10,7 +10,7 @@ Public Class frmChart
     ' ----------------------------------------------------------------
     ' Redimensionare grafic cand fereastra este schimbata
     ' ----------------------------------------------------------------
-    Private Sub frmChart_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmChart_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize, Me.Shown
         Try
             ' The chart is docked to the top, so its width follows the form; 70 leaves a strip for
             ' the buttons.

@@ -370,10 +370,10 @@ Partial Public Class frmGPSAdv
 
                 ' The lists and marker tooltips are updated only when the name actually changed.
                 If itm.Name <> lstTerminals.SelectedItem Then
-                    lstTerminals.Items.Remove(txtNumeTerminal.Text)
-                    lstTerminals.Items.Add(itm.Name)
-                    frmMain.lstAGTerminals.Items.Remove(frmMain.lstAGTerminals.SelectedItem)
+                    frmMain.lstAGTerminals.Items.Remove(lstTerminals.SelectedItem)
                     frmMain.lstAGTerminals.Items.Add(itm.Name)
+                    lstTerminals.Items.Remove(lstTerminals.SelectedItem)
+                    lstTerminals.Items.Add(itm.Name)
                     ' The main form's group-filtered lists are rebuilt so they show the new name.
                     frmMain.cmbTHShowGroup_SelectedIndexChanged(Nothing, Nothing)
                     frmMain.cmbTShowGroup_SelectedIndexChanged(Nothing, Nothing)

@@ -183,7 +183,7 @@ Partial Public Class frmMain
                                     MapCalcOverlay.Markers(i + 1).ToolTipText = "P" & i + 1 & " Pauza " & MapCalcOverlay.Markers(i + 1).Tag & " min" _
                                         & vbCrLf & "D: " & tmpRout.Distance.ToString("F3") & vbCrLf & "T: " & CalcDistRoute.Distance.ToString("F3")
 
-                                    ReDim Preserve PauseIndex(ArrPIndex) : PauseIndex(ArrPIndex).Index = CUInt(tmpRout.Points.Count - 1)
+                                    ReDim Preserve PauseIndex(ArrPIndex) : PauseIndex(ArrPIndex).Index = CUInt(CalcDistRoute.Points.Count - 1)
                                     PauseIndex(ArrPIndex).Pause = MapCalcOverlay.Markers(i + 1).Tag : TTotalPauza += PauseIndex(ArrPIndex).Pause : ArrPIndex += 1
                                 Else : MapCalcOverlay.Markers(i + 1).ToolTipText = "P" & i + 1 & vbCrLf & "D: " & tmpRout.Distance.ToString("F3") & vbCrLf & "T: " & CalcDistRoute.Distance.ToString("F3")
                                 End If

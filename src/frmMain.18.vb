@@ -109,10 +109,9 @@ Partial Public Class frmMain
 
                 If btnAGModifyTerm.Text = "Salvare" Then
 
-                    Dim TmpType As TerminalsType
                     Dim CheckName As Boolean = False
+                    If MyTerminal.Name <> txtAGTermName.Text Then CheckName = True
                     MyTerminal.Name = txtAGTermName.Text
-                    MyTerminal.Tip = TmpType
                     MyTerminal.Group = cmbAGGroup.Text
                     MyTerminal.NrVagon = txtAGVagon.Text
                     MyTerminal.CapTank = numAGCapTank.Value
@@ -124,7 +123,6 @@ Partial Public Class frmMain
                     ' zero consumption forces None, overriding any selected type.
                     If MyTerminal.ConsumMediuNorm > 0 And MyTerminal.TipNorma = TipNorma.None Then MyTerminal.TipNorma = TipNorma.PerKM
                     If MyTerminal.ConsumMediuNorm = 0 Then MyTerminal.TipNorma = TipNorma.None
-                    If MyTerminal.Name <> txtAGTermName.Text Then CheckName = True
 
                     ' Fields are joined with "|" and the message ends with "`~", so a name, group,
                     ' wagon or driver containing either would shift the fields. CUInt rounds the

@@ -263,13 +263,13 @@ Partial Public Class frmMain
                     Dim wday As String
                     'adaug datele in grafic
                     For i = 0 To nrGr - 1
-                        ' Axis text for bucket i runs from min + width*i to min + width*(i+1) - 1.
-                        ' For example, min 5, width 10 and i 2 give "25-34".
-                        wday = (grInterval * i + minSpeed).ToString & "-" & ((grInterval * (i + 1) - 1) + minSpeed).ToString
+                        ' Axis text for bucket i names the speeds it holds: min + width*i + 1 (min itself
+                        ' for bucket 0) to min + width*(i+1). For example, min 5, width 10 and i 2 give "26-35".
+                        wday = (grInterval * i + minSpeed + If(i = 0, 0, 1)).ToString & "-" & (grInterval * (i + 1) + minSpeed).ToString
 
                         .Chart.Series(0).Points.AddXY(i, groupData(i))
                         .Chart.Series(0).Points(i).ToolTip = groupData(i)
-                        .Chart.Series(0).Points(i).Label = (groupData(i) / UBoundData).ToString("P")
+                        .Chart.Series(0).Points(i).Label = (groupData(i) / (UBoundData + 1)).ToString("P")
                         .Chart.Series(0).Points(i).AxisLabel = wday
 
                         BackWork.ReportProgress(IIf(i = 0, 0, i / UBoundData * 100))

@@ -435,7 +435,7 @@ Partial Public Class frmMain
         Try
             ' Enter triggers the login button only while it still offers to connect. Otherwise
             ' Enter is left unbound.
-            If Me.btnTHLogin.Text = "Conctare" Then
+            If Me.btnTHLogin.Text = "Conectare" Then
                 Me.AcceptButton = DirectCast(Me.btnTHLogin, System.Windows.Forms.IButtonControl)
             Else
                 Me.AcceptButton = Nothing

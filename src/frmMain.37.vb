@@ -274,6 +274,10 @@ Partial Public Class frmMain
                     If Boolean.TryParse(linieimp(1), bval) Then
                         ShowBlueList = bval
                     End If
+                Case "SavPinPos"
+                    If Boolean.TryParse(linieimp(1), bval) Then
+                        SavPinPos = bval
+                    End If
                 Case "ShowDifOdoRFP"
                     If Boolean.TryParse(linieimp(1), bval) Then
                         ShowDifOdoRFP = bval
@@ -476,7 +480,8 @@ Partial Public Class frmMain
     Friend Sub ReadSettings()
         Try
             Dim filesettings As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\Config.ini"
-            If Not System.IO.File.Exists(filesettings) Then Exit Sub
+            ' A first start has no settings folder yet: it is made here, so the files written before SaveSettings have one.
+            If Not System.IO.File.Exists(filesettings) Then System.IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor") : Exit Sub
             For Each Line As String In System.IO.File.ReadAllLines(filesettings)
                 MemSetting(Line)
             Next

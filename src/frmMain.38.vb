@@ -175,6 +175,7 @@ Partial Public Class frmMain
             writersettings.WriteLine("ShowBlueMarkers=" & ShowBlueMarkers)
             writersettings.WriteLine("ShowBlueMarkersLimit=" & ShowBlueMarkersLimit)
             writersettings.WriteLine("ShowBlueList=" & ShowBlueList)
+            writersettings.WriteLine("SavPinPos=" & SavPinPos)
             writersettings.WriteLine("ShowDifOdoRFP=" & ShowDifOdoRFP)
             writersettings.WriteLine("ShowOdoIndexFP=" & ShowOdoIndexFP)
             writersettings.WriteLine("ShowOdoIndexFAZ=" & ShowOdoIndexFAZ)
@@ -284,7 +285,7 @@ Partial Public Class frmMain
         Try
             Dim Lines As New List(Of String)
             For Each pos As GMarkerGoogle In PinPosOverlay.Markers
-                Lines.Add(pos.ToolTipText & "|" & pos.Position.Lng & "|" & pos.Position.Lat & "|" & CInt(pos.Type))
+                Lines.Add(pos.ToolTipText.Replace(vbCrLf, " ").Replace(vbLf, " ") & "|" & pos.Position.Lng & "|" & pos.Position.Lat & "|" & CInt(pos.Type))
             Next
             File.WriteAllLines(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\PinPos.ini", Lines)
         Catch ex As Exception

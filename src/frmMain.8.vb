@@ -282,6 +282,7 @@ Partial Public Class frmMain
             ' Every item is first reset to its default visibility and then enabled by rights and
             ' hit tests. This keeps items from an earlier click from lingering.
             If e.Button = Windows.Forms.MouseButtons.Right Then
+                POICircularToEdit = Nothing : RClickPOIPoly = Nothing : tmpPozKmSel = Nothing
                 'pt creare POI cerc , poligonal sau calcul distanta
                 tsmiPOICircular.Visible = True
                 tsmiPOIPoligonal.Visible = True

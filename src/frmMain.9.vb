@@ -433,9 +433,9 @@ Partial Public Class frmMain
                 tmpRClickPoint = e.Location
                 tsmiLinkGoogleStreetView_Click(Nothing, Nothing)
             End If
-            ' Polygon editing takes clicks from any button, but not during a drag or while the
-            ' mouse is held down.
-            If Not bolEditPOIPolyMode Or MainMap.IsDragging Then
+            ' Polygon editing takes left clicks only (the right one opens the menu), but not during a
+            ' drag or while the mouse is held down.
+            If Not bolEditPOIPolyMode Or MainMap.IsDragging Or e.Button <> Windows.Forms.MouseButtons.Left Then
                 Exit Sub
             End If
             If MouseIsDown Then Exit Sub

@@ -1072,6 +1072,7 @@ Partial Class frmMain
         Me.lblRLegendItems.Text = "Legenda"
         'clbRLegendItems
         Me.clbRLegendItems.CheckOnClick = True
+        Me.clbRLegendItems.Items.AddRange(New Object() {"Min", "Max", "Avg", "Total"})
         Me.clbRLegendItems.Visible = False
         Me.clbRLegendItems.Location = New System.Drawing.Point(6, 482)
         Me.clbRLegendItems.Name = "clbRLegendItems"
@@ -1098,6 +1099,7 @@ Partial Class frmMain
         Me.lblOLoginServer.Name = "lblOLoginServer"
         Me.lblOLoginServer.Text = "Server"
         'cmbOLoginServer
+        Me.cmbOLoginServer.Items.AddRange(New Object() {"srv1.tracking.example", "srv2.tracking.example", "srv3.tracking.example", "srv4.tracking.example", "srv5.tracking.example"})
         Me.cmbOLoginServer.Location = New System.Drawing.Point(60, 19)
         Me.cmbOLoginServer.Name = "cmbOLoginServer"
         Me.cmbOLoginServer.Size = New System.Drawing.Size(220, 21)
@@ -1472,6 +1474,7 @@ Partial Class frmMain
         Me.lblAPPCategorii.Text = "Categorie"
         'cmbAPCategorii
         Me.cmbAPCategorii.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbAPCategorii.Sorted = True
         Me.cmbAPCategorii.Location = New System.Drawing.Point(80, 6)
         Me.cmbAPCategorii.Name = "cmbAPCategorii"
         Me.cmbAPCategorii.Size = New System.Drawing.Size(200, 21)
@@ -1518,7 +1521,6 @@ Partial Class frmMain
         Me.lblAEDocs.Name = "lblAEDocs"
         Me.lblAEDocs.Text = "Documente"
         'clbAEDocs
-        Me.clbAEDocs.CheckOnClick = True
         Me.clbAEDocs.Location = New System.Drawing.Point(6, 208)
         Me.clbAEDocs.Name = "clbAEDocs"
         Me.clbAEDocs.Size = New System.Drawing.Size(274, 49)
@@ -1566,7 +1568,6 @@ Partial Class frmMain
         Me.lblAEEvScadente.Name = "lblAEEvScadente"
         Me.lblAEEvScadente.Text = "Evenimente scadente"
         'clbAEEvScadente
-        Me.clbAEEvScadente.CheckOnClick = True
         Me.clbAEEvScadente.Location = New System.Drawing.Point(6, 367)
         Me.clbAEEvScadente.Name = "clbAEEvScadente"
         Me.clbAEEvScadente.Size = New System.Drawing.Size(274, 49)

@@ -121,7 +121,7 @@ Partial Public Class frmMain
                         Dim strText As String = TempIOArray(i).Name
                         Chart.Chart.Series(0).Points.AddXY(i, IOVals(i))
                         Chart.Chart.Series(0).Points(i).ToolTip = IOVals(i)
-                        Chart.Chart.Series(0).Points(i).Label = (IOVals(i) / RecLeng).ToString("P")
+                        Chart.Chart.Series(0).Points(i).Label = (IOVals(i) / (RecLeng + 1)).ToString("P")
                         Chart.Chart.Series(0).Points(i).AxisLabel = strText
                     Next
 
@@ -234,10 +234,10 @@ Partial Public Class frmMain
                     Chart.Chart.Titles(0).Text = Args.Terminal.Name & "-" & GetIOElemName(Args.IoElemId, Args.Terminal)
 
                     For i As UInt32 = 0 To NrStep - 1
-                        Dim strText As String = (StepVal * i + MinVal).ToString & "-" & (StepVal * (i + 1) - 1 + MinVal).ToString
+                        Dim strText As String = (StepVal * i + MinVal + If(i = 0, 0, 1)).ToString & "-" & (StepVal * (i + 1) + MinVal).ToString
                         Chart.Chart.Series(0).Points.AddXY(i, IOVals(i))
                         Chart.Chart.Series(0).Points(i).ToolTip = IOVals(i)
-                        Chart.Chart.Series(0).Points(i).Label = (IOVals(i) / RecLeng).ToString("P")
+                        Chart.Chart.Series(0).Points(i).Label = (IOVals(i) / (RecLeng + 1)).ToString("P")
                         Chart.Chart.Series(0).Points(i).AxisLabel = strText
                         BackWork.ReportProgress(IIf(i = 0, 0, i / RecLeng * 100))
                         If worker.CancellationPending Then

@@ -295,6 +295,8 @@ Partial Public Class frmReports
     Private Sub dgvRep_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvRep.CellEndEdit
         Select Case TypeReport
             Case ReportType.FAZ
+                ' Refuels, drains and balance show the save button, as dgvRep_CellParsing does where it runs.
+                If e.ColumnIndex >= 4 And e.ColumnIndex <= 6 Then btnSaveData.Visible = True
                 RecalcFAZ()
             Case ReportType.RaportAlimentari
                 RecalcRepAlim()

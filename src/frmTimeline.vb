@@ -91,9 +91,14 @@ Public Class frmTimeline
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
-        Dim PrintDlg As New PrintDialog
-        PrintDlg.Document = GetPrintDocument()
-        If PrintDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then PrintDlg.Document.Print()
+        Try
+            Dim PrintDlg As New PrintDialog
+            PrintDlg.Document = GetPrintDocument()
+            If PrintDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then PrintDlg.Document.Print()
+        Catch ex As Printing.InvalidPrinterException
+            MessageBox.Show("Eroare la tiparirea graficului. Va rog reincercati." & vbCrLf & _
+                "Daca problema persista va rog contactati administratorul.", "Eroare Tiparire Grafic", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     ' The timeline image scaled to the margin width, as frmChart prints its chart.

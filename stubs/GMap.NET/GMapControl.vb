@@ -96,9 +96,9 @@ Namespace GMap.NET.WindowsForms
             If Not HoldInvalidation Then Invalidate()
         End Sub
 
-        ' Web Mercator: a world of 256 * 2^Zoom pixels; MercY runs 0 (north) to 1 (south).
+        ' Web Mercator: a world of 256 * 2^Zoom pixels; MercY runs 0 (north) to 1 (south), latitudes clipped to its limit.
         Private Shared Function MercY(ByVal lat As Double) As Double
-            Dim s As Double = Math.Sin(lat * Math.PI / 180)
+            Dim s As Double = Math.Sin(Math.Max(-85.05112878, Math.Min(85.05112878, lat)) * Math.PI / 180)
             Return 0.5 - Math.Log((1 + s) / (1 - s)) / (4 * Math.PI)
         End Function
         Private Function Shift(ByVal c As PointLatLng, ByVal dx As Double, ByVal dy As Double) As PointLatLng

@@ -1,5 +1,6 @@
 ' This project's replacement for GMap.NET (namespace GMap.NET.MapProviders): the providers the program names,
-' with their names and keys. No tiles, geocoding or routing are fetched: every lookup answers "no result" at once.
+' with their names and keys. No tiles, geocoding or routing are fetched: geocoding answers "no result" at once, and a
+' route is the straight segment from its start to its end.
 Namespace GMap.NET.MapProviders
 
     Public MustInherit Class GMapProvider
@@ -27,7 +28,7 @@ Namespace GMap.NET.MapProviders
             Return Nothing
         End Function
         Public Function GetRoute(ByVal start As PointLatLng, ByVal [end] As PointLatLng, ByVal avoidHighways As Boolean, ByVal walkingMode As Boolean, ByVal zoom As Integer) As MapRoute Implements RoutingProvider.GetRoute
-            Return Nothing
+            Return New MapRoute({start, [end]}, "Route")
         End Function
     End Class
 
