@@ -136,9 +136,8 @@ Partial Public Class frmMain
                     AddGrupToControls(MyTerminal.Group)
                     ReinitTerminalsAdminUI()
 
+                    ' ReinitTerminalsAdminUI has already rebuilt lstAGTerminals with the new name.
                     If CheckName = True Then
-                        lstAGTerminals.Items.Remove(lstAGTerminals.SelectedItem)
-                        lstAGTerminals.Items.Add(MyTerminal.Name)
                         ' Rerun the filter handlers so every terminal list shows the new name.
                         cmbTHShowGroup_SelectedIndexChanged(Nothing, Nothing)
                         cmbTShowGroup_SelectedIndexChanged(Nothing, Nothing)

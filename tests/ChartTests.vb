@@ -6,19 +6,24 @@ Imports Xunit
 
 ' The speed chart as frmMain builds it, then what frmChart does with it: the image and the legend highlight.
 Public Class ChartTests
-    <Fact>
-    Public Sub Speed_chart_has_a_series_per_day_and_draws_legend_highlight_and_image()
+    ''' <summary>frmMain's MakeSpeedReport on these records, as the report worker runs it.</summary>
+    Private Shared Function MakeSpeedReport(ByVal recs As AVLRecord(), ByVal args As ArgsForReport) As frmChart
         Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
         GC.SuppressFinalize(f)
+        f.TermModel = New TerminalsModel
         GetType(frmMain).GetField("_BackWork", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, New BackgroundWorker With {.WorkerReportsProgress = True})
+        GetType(frmMain).GetField("ReportsRecords", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, recs)
+        args.Terminal = New TerminalInfoCL With {.Id = 1, .Name = "B 01 GPS"}
+        Return CType(GetType(frmMain).GetMethod("MakeSpeedReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
+            {args, New BackgroundWorker, New DoWorkEventArgs(Nothing)}), frmChart)
+    End Function
+
+    <Fact>
+    Public Sub Speed_chart_has_a_series_per_day_and_draws_legend_highlight_and_image()
         ' Two days, 08:00-09:50 every 10 minutes.
         Dim recs = Enumerable.Range(0, 24).Select(Function(i) New AVLRecord With {
             .DateTime = New Date(2024, 3, 4 + i \ 12, 8, 0, 0).AddMinutes(10 * (i Mod 12)), .Speed = CUShort(20 + 5 * (i Mod 7))}).ToArray
-        GetType(frmMain).GetField("ReportsRecords", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, recs)
-        Dim args As New ArgsForReport With {.Terminal = New TerminalInfoCL With {.Id = 1, .Name = "B 01 GPS"},
-            .DataFrom = recs(0).DateTime, .DataTo = recs(23).DateTime, .SelItemLegend = 8 + 2}
-        Dim fc = CType(GetType(frmMain).GetMethod("MakeSpeedReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
-            {args, New BackgroundWorker, New DoWorkEventArgs(Nothing)}), frmChart)
+        Dim fc = MakeSpeedReport(recs, New ArgsForReport With {.DataFrom = recs(0).DateTime, .DataTo = recs(23).DateTime, .SelItemLegend = 8 + 2})
         Dim c = fc.Chart
         Assert.Equal({"04-03-2024", "05-03-2024"}, c.Series.Select(Function(s) s.Name))
         Assert.Equal(SeriesChartType.Polar, c.Series(1).ChartType)
@@ -38,6 +43,17 @@ Public Class ChartTests
         GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c,
             {New MouseEventArgs(MouseButtons.None, 0, pt.x, pt.y, 0)})
         Assert.Equal({1, 3}, c.Series.Select(Function(s) s.BorderWidth))
+        fc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Grouped_speed_chart_names_the_speeds_of_each_bar_and_counts_every_record()
+        ' Speeds 0, 0, 0 and 60: six bars 10 km/h wide; 60 falls in the last one.
+        Dim recs = {0, 0, 0, 60}.Select(Function(v, i) New AVLRecord With {.DateTime = New Date(2024, 3, 4, 8, 0, 0).AddMinutes(10 * i), .Speed = CUShort(v)}).ToArray
+        Dim fc = MakeSpeedReport(recs, New ArgsForReport With {.Grupat = True})
+        Dim pts = fc.Chart.Series(0).Points
+        Assert.Equal({"0-10", "11-20", "21-30", "31-40", "41-50", "51-60"}, pts.Select(Function(p) p.AxisLabel))
+        Assert.Equal({(0.75).ToString("P"), (0.25).ToString("P")}, {pts(0).Label, pts(5).Label})
         fc.Dispose()
     End Sub
 End Class

@@ -1,5 +1,8 @@
 Imports System.IO
 Imports System.Runtime.Serialization
+Imports GMap.NET
+Imports GMap.NET.WindowsForms
+Imports GMap.NET.WindowsForms.Markers
 
 ' frmMain's own small rules and its settings file, through the members the program calls.
 Public Class MainTests
@@ -34,17 +37,69 @@ Public Class MainTests
         Dim fisier As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\Config.ini"
         Dim vechi As String = If(File.Exists(fisier), File.ReadAllText(fisier), Nothing)
         Try
-            m.txtOPort.Text = "4321" : m.MinSpeedToIgnore = 7 : m.AutoUpdate = False
+            m.txtOPort.Text = "4321" : m.MinSpeedToIgnore = 7 : m.AutoUpdate = False : m.SavPinPos = False
             m.SaveSettings()
-            m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True
+            m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
             m.ReadSettings()
             Assert.Equal(4321, CInt(m.Port))
             Assert.Equal("4321", m.txtOPort.Text)
             Assert.Equal(7, CInt(m.MinSpeedToIgnore))
             Assert.False(m.AutoUpdate)
+            Assert.False(m.SavPinPos)
         Finally
-            m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True
+            m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
             If vechi Is Nothing Then File.Delete(fisier) Else File.WriteAllText(fisier, vechi)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Pins_kept_at_exit_come_back_at_the_next_start_also_with_a_two_line_label()
+        Dim m As frmMain = GPS_Fleet_Monitor.My.MyProject.Forms.frmMain
+        Dim fisier As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\PinPos.ini"
+        Dim vechi As String = If(File.Exists(fisier), File.ReadAllText(fisier), Nothing)
+        Try
+            m.ReadSettings()
+            m.PinPosOverlay = New GMapOverlay("PinPosOverlay")
+            ' The label "Cautare Coordonate" gives its pin.
+            m.PinPosOverlay.Markers.Add(New GMarkerGoogle(New PointLatLng(44.44, 26.13), GMarkerGoogleType.red_pushpin) With {.ToolTipText = "Latitudine: 44,44" & vbCrLf & "Longitudine: 26,13"})
+            m.PinPosOverlay.Markers.Add(New GMarkerGoogle(New PointLatLng(45.5, 25.5), GMarkerGoogleType.red_pushpin) With {.ToolTipText = "Depozit"})
+            m.SavePinPos()
+            m.PinPosOverlay = New GMapOverlay("PinPosOverlay")
+            m.LoadPinPos()
+            Assert.Equal({"Latitudine: 44,44 Longitudine: 26,13", "Depozit"}, m.PinPosOverlay.Markers.Select(Function(p) p.ToolTipText))
+            Assert.Equal(45.5, m.PinPosOverlay.Markers(1).Position.Lat, 5)
+        Finally
+            If vechi Is Nothing Then File.Delete(fisier) Else File.WriteAllText(fisier, vechi)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Optiuni_Avansate_presets_a_port_and_Apply_hands_the_values_to_the_panel_that_login_and_Config_ini_read()
+        Dim m As frmMain = GPS_Fleet_Monitor.My.MyProject.Forms.frmMain
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        ' Apply redraws the map's overlays, which frmMain_Load makes; no "what is new" box or update check at the start.
+        Dim v As Version = GetType(frmMain).Assembly.GetName().Version
+        AddHandler m.Load, Sub()
+                               GetType(frmMain).GetField("Version", flags).SetValue(m, v.Major & "." & v.Minor)
+                               m.ShowWhatIsNew = False : m.AutoUpdate = False
+                           End Sub
+        m.Show()
+        GetType(frmMain).GetMethod("btnOOptiuniAvansate_Click", flags).Invoke(m, {Nothing, EventArgs.Empty})
+        Dim d As frmAdvOpt = Application.OpenForms.OfType(Of frmAdvOpt).Last
+        Try
+            d.cmbOCLoginServer.SelectedItem = "srv2.tracking.example"
+            Assert.Equal("2501", d.txtOCPort.Text)
+            d.chkOCRemeberPass.Checked = True
+            d.chkOPShowPOIonMap.Checked = False
+            GetType(frmAdvOpt).GetMethod("btnOAplly_Click", flags).Invoke(d, {Nothing, EventArgs.Empty})
+            Assert.Equal("srv2.tracking.example", m.cmbOLoginServer.Text)
+            Assert.Equal("2501", m.txtOPort.Text)
+            Assert.True(m.chkORemeberPass.Checked)
+            Assert.False(m.chkOShowPOIonMap.Checked)
+        Finally
+            d.Close() : m.Hide()
+            m.cmbOLoginServer.Text = "127.0.0.1" : m.txtOPort.Text = "1501" : m.chkORemeberPass.Checked = False : m.chkOShowPOIonMap.Checked = True
+            m.RemeberPass = False : m.ShowPOIonMap = True : m.btnOOptiuniAvansate.Enabled = True
         End Try
     End Sub
 End Class
