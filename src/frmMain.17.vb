@@ -292,12 +292,12 @@ Partial Public Class frmMain
                 frmAdvOpt.cmbOTLineColorCreateRoute.Items.Add(colorprop.Name)
             Next
 
-            ' The current server is added if missing so that SelectedItem can match it.
-            If Not frmAdvOpt.cmbOCLoginServer.Items.Contains(Server) Then frmAdvOpt.cmbOCLoginServer.Items.Add(Server)
-            frmAdvOpt.cmbOCLoginServer.SelectedItem = Server
-            frmAdvOpt.txtOCPort.Text = CStr(Port)
-            frmAdvOpt.chkOCRemeberPass.Checked = RemeberPass
-            frmAdvOpt.chkOCAutoLogin.Checked = Autologin
+            ' The tab shows what panel Optiuni holds now; the server is added if missing so that SelectedItem can match it.
+            If Not frmAdvOpt.cmbOCLoginServer.Items.Contains(cmbOLoginServer.Text) Then frmAdvOpt.cmbOCLoginServer.Items.Add(cmbOLoginServer.Text)
+            frmAdvOpt.cmbOCLoginServer.SelectedItem = cmbOLoginServer.Text
+            frmAdvOpt.txtOCPort.Text = txtOPort.Text
+            frmAdvOpt.chkOCRemeberPass.Checked = chkORemeberPass.Checked
+            frmAdvOpt.chkOCAutoLogin.Checked = chkOAutoLogin.Checked
             frmAdvOpt.cmbOCLanguage.DataSource = System.Enum.GetValues(GetType(MyLanguageType))
             frmAdvOpt.cmbOCLanguage.SelectedItem = Language.ToString()
             frmAdvOpt.chkOCAutoUpdate.Checked = AutoUpdate

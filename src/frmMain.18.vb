@@ -166,6 +166,13 @@ Partial Public Class frmMain
 
     Private Sub btnAGAdvSet_Click(sender As System.Object, e As System.EventArgs) Handles btnAGAdvSet.Click
         Try
+            ' The models come once, at login; a window opened after Iesire (which disposes the
+            ' last one) gets them from TermModel.
+            If frmGPSAdv.cmbModel.Items.Count = 0 AndAlso TermModel IsNot Nothing Then
+                For Each Mdl As TerminalModel In TermModel
+                    frmGPSAdv.cmbModel.Items.Add(Mdl.Model)
+                Next
+            End If
             For Each myterm As Object In MyTerminalsList
                 Dim TmpTerm As TerminalInfoCL = CType(myterm, TerminalInfoCL)
                 frmGPSAdv.lstTerminals.Items.Add(TmpTerm.Name)

@@ -223,9 +223,9 @@ Partial Public Class frmMain
                     'determinam cea mai buna marime a grupului relativ la domeniu cu criteriul 10 grupuri
                     For k As Integer = 0 To rangeGroups.Length - 1
                         grInterval = rangeGroups(k)
-                        ' "/" gives a Double and the assignment rounds it to nearest, halves to
-                        ' even. A range of 134 with width 10 gives 13 groups, and 135 gives 14.
-                        nrGr = rng / grInterval
+                        ' The count is taken upward, so the maximum lands in the last group. A
+                        ' range of 84 with width 10 gives 9 groups.
+                        nrGr = Ceiling(rng / grInterval)
                         If (nrGr <= 10) AndAlso (nrGr > bestNrGr) Then 'grapa de 9 grupuri pentru cand nrgr<10
                             bestNrGr = nrGr
                             bestIndex = grInterval
@@ -233,12 +233,12 @@ Partial Public Class frmMain
                         End If
                         If (nrGr <= 20) And (nrGr >= 10) Then Exit For
                     Next
-                    ' After a full pass nrGr holds the count for the last candidate, which is zero
-                    ' unless the range exceeds 50000, so the remembered best is used instead. If
-                    ' every speed is equal the range is 0 and no candidate yields a group. Then
+                    ' After a full pass nrGr holds the count for the last candidate, 1 unless the
+                    ' range exceeds 100000, so the remembered best is used instead. If every
+                    ' speed is equal the range is 0 and no candidate yields a group. Then
                     ' nrGr - 1 underflows the unsigned type and throws, the Catch reports it, and
                     ' Nothing is returned.
-                    If nrGr = 0 Then
+                    If nrGr <= bestNrGr Then
                         nrGr = bestNrGr
                         grInterval = bestIndex
                     End If

@@ -557,7 +557,9 @@ Partial Public Class frmMain
                 Dim Id As UInt32 = MyTerminalsList.Item(lstAETerminals.SelectedItem).Id
                 Dim SelDoc As Doc = GetDocSel(Id)
                 Dim AlertMsg As Boolean = CBool(e.NewValue)
-                Dim DataExp As Date = dtpAEDataExp.Value.Date
+                ' The picker may still show the previous document's date here; an edited date is
+                ' already stored by DocModify, so the document's own date is sent.
+                Dim DataExp As Date = SelDoc.DataExp
                 SendMessage("MDC|" & Id & "|" & SelDoc.idDoc & "|" & DataExp.Subtract(New Date(2010, 1, 1, 0, 0, 0, 0)).TotalSeconds.ToString &
                             "|" & AlertMsg & "`~")
                 SelDoc.DataExp = DataExp

@@ -202,10 +202,10 @@ Partial Public Class frmMain
                     ' This matters when the loop ran out without finding a 10 to 20 bucket width.
                     ' NrStep then holds the last width's count, so fall back to the best width of
                     ' 10 or fewer. E.g. diffM 60 ends with 100000 giving 1 bucket and switches
-                    ' back to width 10 with 6 buckets. If every width needs more than 20 buckets,
-                    ' the last width, 100000, stays.
+                    ' back to width 10 with 6 buckets, and diffM 10 to width 10 with 1 bucket. If
+                    ' every width needs more than 20 buckets, the last width, 100000, stays.
                     If NStepMax > 0 Then
-                        If NrStep < NStepMax Then
+                        If NrStep <= NStepMax Then
                             NrStep = NStepMax
                             StepVal = BestNrStep
                         End If

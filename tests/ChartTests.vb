@@ -6,15 +6,16 @@ Imports Xunit
 
 ' The speed chart as frmMain builds it, then what frmChart does with it: the image and the legend highlight.
 Public Class ChartTests
-    ''' <summary>frmMain's MakeSpeedReport on these records, as the report worker runs it.</summary>
-    Private Shared Function MakeSpeedReport(ByVal recs As AVLRecord(), ByVal args As ArgsForReport) As frmChart
+    ''' <summary>frmMain's MakeSpeedReport (or the named report) on these records, as the report worker runs it.</summary>
+    Private Shared Function MakeSpeedReport(ByVal recs As AVLRecord(), ByVal args As ArgsForReport, Optional ByVal report As String = "MakeSpeedReport") As frmChart
         Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
         GC.SuppressFinalize(f)
         f.TermModel = New TerminalsModel
+        f.CommonIOArray = {}
         GetType(frmMain).GetField("_BackWork", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, New BackgroundWorker With {.WorkerReportsProgress = True})
         GetType(frmMain).GetField("ReportsRecords", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, recs)
         args.Terminal = New TerminalInfoCL With {.Id = 1, .Name = "B 01 GPS"}
-        Return CType(GetType(frmMain).GetMethod("MakeSpeedReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
+        Return CType(GetType(frmMain).GetMethod(report, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
             {args, New BackgroundWorker, New DoWorkEventArgs(Nothing)}), frmChart)
     End Function
 
@@ -48,12 +49,20 @@ Public Class ChartTests
 
     <Fact>
     Public Sub Grouped_speed_chart_names_the_speeds_of_each_bar_and_counts_every_record()
-        ' Speeds 0, 0, 0 and 60: six bars 10 km/h wide; 60 falls in the last one.
-        Dim recs = {0, 0, 0, 60}.Select(Function(v, i) New AVLRecord With {.DateTime = New Date(2024, 3, 4, 8, 0, 0).AddMinutes(10 * i), .Speed = CUShort(v)}).ToArray
+        ' Speeds 0, 0, 0 and 84: nine bars 10 km/h wide; 84 falls in the last one.
+        Dim recs = {0, 0, 0, 84}.Select(Function(v, i) New AVLRecord With {.DateTime = New Date(2024, 3, 4, 8, 0, 0).AddMinutes(10 * i), .Speed = CUShort(v)}).ToArray
         Dim fc = MakeSpeedReport(recs, New ArgsForReport With {.Grupat = True})
         Dim pts = fc.Chart.Series(0).Points
-        Assert.Equal({"0-10", "11-20", "21-30", "31-40", "41-50", "51-60"}, pts.Select(Function(p) p.AxisLabel))
-        Assert.Equal({(0.75).ToString("P"), (0.25).ToString("P")}, {pts(0).Label, pts(5).Label})
+        Assert.Equal({"0-10", "11-20", "21-30", "31-40", "41-50", "51-60", "61-70", "71-80", "81-90"}, pts.Select(Function(p) p.AxisLabel))
+        Assert.Equal({(0.75).ToString("P"), (0.25).ToString("P")}, {pts(0).Label, pts(8).Label})
+        fc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Grouped_IO_chart_with_all_values_within_ten_has_one_bar_ten_wide()
+        Dim recs = {13, 19}.Select(Function(v, i) New AVLRecord With {.DateTime = New Date(2024, 3, 4, 8, i, 0), .IoElem = {New IOElement With {.Id = 66, .Value = v}}}).ToArray
+        Dim fc = MakeSpeedReport(recs, New ArgsForReport With {.Grupat = True, .IoElemId = 66}, "MakeIOElemReport")
+        Assert.Equal({"10-20"}, fc.Chart.Series(0).Points.Select(Function(p) p.AxisLabel))
         fc.Dispose()
     End Sub
 End Class

@@ -74,7 +74,7 @@ Public Class MainTests
     End Sub
 
     <Fact>
-    Public Sub Optiuni_Avansate_presets_a_port_and_Apply_hands_the_values_to_the_panel_that_login_and_Config_ini_read()
+    Public Sub Optiuni_Avansate_shows_the_panel_values_presets_a_port_and_Apply_hands_the_values_to_the_panel_that_login_and_Config_ini_read()
         Dim m As frmMain = GPS_Fleet_Monitor.My.MyProject.Forms.frmMain
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         ' Apply redraws the map's overlays, which frmMain_Load makes; no "what is new" box or update check at the start.
@@ -84,9 +84,11 @@ Public Class MainTests
                                m.ShowWhatIsNew = False : m.AutoUpdate = False
                            End Sub
         m.Show()
+        m.cmbOLoginServer.Text = "127.0.0.1" : m.txtOPort.Text = "1512"
         GetType(frmMain).GetMethod("btnOOptiuniAvansate_Click", flags).Invoke(m, {Nothing, EventArgs.Empty})
         Dim d As frmAdvOpt = Application.OpenForms.OfType(Of frmAdvOpt).Last
         Try
+            Assert.Equal({"127.0.0.1", "1512"}, {d.cmbOCLoginServer.Text, d.txtOCPort.Text})
             d.cmbOCLoginServer.SelectedItem = "srv2.tracking.example"
             Assert.Equal("2501", d.txtOCPort.Text)
             d.chkOCRemeberPass.Checked = True

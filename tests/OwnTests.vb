@@ -128,6 +128,18 @@ Public Class OwnTests
     End Sub
 
     <Fact>
+    Public Sub Setari_Avansate_opened_again_after_Iesire_lists_the_models_of_the_login_once()
+        Dim m As frmMain = Principal()
+        m.TermModel = Nothing
+        GetType(frmMain).GetMethod("MakeTerminalsModelList", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m, {"TMD|1|FMB920|0"})
+        For Each deschidere In {1, 2}
+            GetType(frmMain).GetMethod("btnAGAdvSet_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m, {Nothing, EventArgs.Empty})
+            Assert.Equal({"FMB920"}, GPS_Fleet_Monitor.My.MyProject.Forms.frmGPSAdv.cmbModel.Items.Cast(Of String))
+            GPS_Fleet_Monitor.My.MyProject.Forms.frmGPSAdv.btnExit.PerformClick()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub HeaderDN_editor_writes_the_line_GetDNAntetInfo_reads_and_keeps_the_others()
         CuFisier("HeaderDN.ini", "D Sud-CJ;Sectia 2;Ion;Firma B;Ana" & vbCrLf,
             Sub()
