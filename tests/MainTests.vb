@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Runtime.Serialization
 Imports GMap.NET
 Imports GMap.NET.WindowsForms
@@ -34,43 +33,40 @@ Public Class MainTests
     Public Sub Settings_saved_to_Config_ini_are_read_back_at_the_next_start()
         Dim m As frmMain = GPS_Fleet_Monitor.My.MyProject.Forms.frmMain
         If m.MainMap.MapProvider Is Nothing Then m.MainMap.MapProvider = GMap.NET.MapProviders.OpenStreetMapProvider.Instance
-        Dim fisier As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\Config.ini"
-        Dim vechi As String = If(File.Exists(fisier), File.ReadAllText(fisier), Nothing)
-        Try
-            m.txtOPort.Text = "4321" : m.MinSpeedToIgnore = 7 : m.AutoUpdate = False : m.SavPinPos = False
-            m.SaveSettings()
-            m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
-            m.ReadSettings()
-            Assert.Equal(4321, CInt(m.Port))
-            Assert.Equal("4321", m.txtOPort.Text)
-            Assert.Equal(7, CInt(m.MinSpeedToIgnore))
-            Assert.False(m.AutoUpdate)
-            Assert.False(m.SavPinPos)
-        Finally
-            m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
-            If vechi Is Nothing Then File.Delete(fisier) Else File.WriteAllText(fisier, vechi)
-        End Try
+        OwnTests.CuFisier("Config.ini", "",
+            Sub()
+                Try
+                    m.txtOPort.Text = "4321" : m.MinSpeedToIgnore = 7 : m.AutoUpdate = False : m.SavPinPos = False
+                    m.SaveSettings()
+                    m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
+                    m.ReadSettings()
+                    Assert.Equal(4321, CInt(m.Port))
+                    Assert.Equal("4321", m.txtOPort.Text)
+                    Assert.Equal(7, CInt(m.MinSpeedToIgnore))
+                    Assert.False(m.AutoUpdate)
+                    Assert.False(m.SavPinPos)
+                Finally
+                    m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
+                End Try
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub Pins_kept_at_exit_come_back_at_the_next_start_also_with_a_two_line_label()
         Dim m As frmMain = GPS_Fleet_Monitor.My.MyProject.Forms.frmMain
-        Dim fisier As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\PinPos.ini"
-        Dim vechi As String = If(File.Exists(fisier), File.ReadAllText(fisier), Nothing)
-        Try
-            m.ReadSettings()
-            m.PinPosOverlay = New GMapOverlay("PinPosOverlay")
-            ' The label "Cautare Coordonate" gives its pin.
-            m.PinPosOverlay.Markers.Add(New GMarkerGoogle(New PointLatLng(44.44, 26.13), GMarkerGoogleType.red_pushpin) With {.ToolTipText = "Latitudine: 44,44" & vbCrLf & "Longitudine: 26,13"})
-            m.PinPosOverlay.Markers.Add(New GMarkerGoogle(New PointLatLng(45.5, 25.5), GMarkerGoogleType.red_pushpin) With {.ToolTipText = "Depozit"})
-            m.SavePinPos()
-            m.PinPosOverlay = New GMapOverlay("PinPosOverlay")
-            m.LoadPinPos()
-            Assert.Equal({"Latitudine: 44,44 Longitudine: 26,13", "Depozit"}, m.PinPosOverlay.Markers.Select(Function(p) p.ToolTipText))
-            Assert.Equal(45.5, m.PinPosOverlay.Markers(1).Position.Lat, 5)
-        Finally
-            If vechi Is Nothing Then File.Delete(fisier) Else File.WriteAllText(fisier, vechi)
-        End Try
+        OwnTests.CuFisier("PinPos.ini", "",
+            Sub()
+                m.ReadSettings()
+                m.PinPosOverlay = New GMapOverlay("PinPosOverlay")
+                ' The label "Cautare Coordonate" gives its pin.
+                m.PinPosOverlay.Markers.Add(New GMarkerGoogle(New PointLatLng(44.44, 26.13), GMarkerGoogleType.red_pushpin) With {.ToolTipText = "Latitudine: 44,44" & vbCrLf & "Longitudine: 26,13"})
+                m.PinPosOverlay.Markers.Add(New GMarkerGoogle(New PointLatLng(45.5, 25.5), GMarkerGoogleType.red_pushpin) With {.ToolTipText = "Depozit"})
+                m.SavePinPos()
+                m.PinPosOverlay = New GMapOverlay("PinPosOverlay")
+                m.LoadPinPos()
+                Assert.Equal({"Latitudine: 44,44 Longitudine: 26,13", "Depozit"}, m.PinPosOverlay.Markers.Select(Function(p) p.ToolTipText))
+                Assert.Equal(45.5, m.PinPosOverlay.Markers(1).Position.Lat, 5)
+            End Sub)
     End Sub
 
     <Fact>

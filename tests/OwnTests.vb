@@ -12,7 +12,7 @@ Public Class OwnTests
     End Function
 
     ' Runs the test with the named file of the user's folder holding the given text, then puts the old file back.
-    Private Shared Sub CuFisier(nume As String, text As String, test As Action)
+    Friend Shared Sub CuFisier(nume As String, text As String, test As Action)
         Dim fisier As String = Path.Combine(Dosar, nume)
         Dim vechi As String = If(File.Exists(fisier), File.ReadAllText(fisier), Nothing)
         Directory.CreateDirectory(Dosar)
