@@ -562,7 +562,6 @@ Partial Public Class frmMain
                 Dim DataExp As Date = SelDoc.DataExp
                 SendMessage("MDC|" & Id & "|" & SelDoc.idDoc & "|" & DataExp.Subtract(New Date(2010, 1, 1, 0, 0, 0, 0)).TotalSeconds.ToString &
                             "|" & AlertMsg & "`~")
-                SelDoc.DataExp = DataExp
                 SelDoc.AlertMsg = AlertMsg
                 ReplaceDocInfo(SelDoc)
             Catch ex As Exception
