@@ -25,11 +25,11 @@ Public Structure AVLRecord
     End Function
     ''' <summary>
     ''' Builds a new array instead of editing the old one, and appends the id when it is absent. If
-    ''' IoElem is Nothing, or there are 256 or more elements, the exception is caught and nothing is
-    ''' stored.
+    ''' IoElem is Nothing, a new array is started.
     ''' </summary>
     Public Sub SetIOValue(ByVal IdIOElemId As UInt16, ByVal NewValue As Integer)
         Try
+            If IoElem Is Nothing Then IoElem = New IOElement() {}
             Dim copyIO(IoElem.Length - 1) As IOElement
             Dim mod_ As Boolean = False
             For i As Integer = 0 To IoElem.Length - 1
@@ -42,7 +42,7 @@ Public Structure AVLRecord
             Next
 
             If Not mod_ Then
-                Dim newIndex As Byte = CByte(copyIO.Length)
+                Dim newIndex As Integer = copyIO.Length
                 ReDim Preserve copyIO(newIndex)
                 copyIO(newIndex).Id = IdIOElemId
                 copyIO(newIndex).Value = NewValue
