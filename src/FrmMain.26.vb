@@ -8,10 +8,10 @@ Partial Public Class frmMain
     'Raport Timp functionare
     Private Function MakeRaportTimpFunctionare(ByVal Args As ArgsForReport, worker As BackgroundWorker, e As DoWorkEventArgs) As Form
         'folosit la rap zilnic si pt perioada
-        Dim ZileComplete As Byte
+        Dim ZileComplete As Integer
         ' Builds the engine working time report, one row per day (Grupat) or one row per session
-        ' plus a daily total. Needs ReportsRecords to hold at least one record. ZileComplete is a
-        ' Byte, so a period touching more than 255 calendar days overflows.
+        ' plus a daily total. Needs ReportsRecords to hold at least one record. ZileComplete is an
+        ' Integer holding the number of calendar days the period touches.
         ZileComplete = 0
         Dim frmRep As New frmReports
         Dim Row As Integer
@@ -32,7 +32,7 @@ Partial Public Class frmMain
         frmRep.dgvRep.Columns.Add("Pos", "Pos")
         frmRep.dgvRep.Columns("Pos").Visible = False
         Dim br1 As New Font(frmRep.dgvRep.Font.FontFamily, frmRep.dgvRep.Font.Size, FontStyle.Bold)
-        Dim I As Byte
+        Dim I As Integer
         ' This changes the shared ReportsRecords array. Any later reader sees DataFrom as the
         ' first record's time.
         If ReportsRecords(0).DateTime.Date = Args.DataFrom.Date Then 'daca vine intervalul manual
