@@ -54,6 +54,7 @@ Public Class GMapMarkerKm
     End Sub
     Public Overrides Sub OnRender(ByVal g As System.Drawing.Graphics)
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        If _TextFont IsNot Nothing Then _TextFont.Dispose()
         _TextFont = New Font("Arial", frmMain.PozKmTextSize, FontStyle.Bold)
         If Not String.IsNullOrEmpty(Text) Then
             Dim rectSize As SizeF = g.MeasureString(Text, _TextFont)
@@ -157,6 +158,7 @@ Public Class GMarkerShape
         ' The reverse translate at the end of the method returns g to its previous origin for the
         ' next marker.
         g.TranslateTransform(ToolTipPosition.X, ToolTipPosition.Y)
+        If FillBrush IsNot Nothing Then FillBrush.Dispose()
         FillBrush = New SolidBrush(Color.FromArgb(255, FillBrushColor))
         ' The container holds the scale and rotation, and EndContainer undoes them before the
         ' final translate.
@@ -166,7 +168,11 @@ Public Class GMarkerShape
         ' rotated.
         g.RotateTransform(Bearing - Overlay.Control.Bearing)
         g.FillPolygon(FillBrush, m_shape)
-        If ShadowNav Then g.FillPolygon(New SolidBrush(Color.FromArgb(255, Color.LimeGreen)), TheNavigatorHalf)
+        If ShadowNav Then
+            Using shadowBrush As New SolidBrush(Color.FromArgb(255, Color.LimeGreen))
+                g.FillPolygon(shadowBrush, TheNavigatorHalf)
+            End Using
+        End If
         If DrawPen IsNot Nothing Then g.DrawPolygon(DrawPen, m_shape)
         g.EndContainer(container)
         g.TranslateTransform(-ToolTipPosition.X, -ToolTipPosition.Y)
