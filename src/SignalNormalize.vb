@@ -7,6 +7,7 @@ Module SignalNormalize
     Dim NSignal() As Double
     Dim SSignal() As Double
     Dim Fsum() As Double
+    Dim Rng As New Random()
     ''' <summary>
     ''' Returns copies of the records with IO element 145 replaced by the signal smoothed over 50
     ''' passes. The input records keep their own IoElem arrays, because SetIOValue assigns a new
@@ -46,13 +47,13 @@ Module SignalNormalize
         Dim Temp1 As Double
         p = 0
         Temp1 = 10
-        p = 1
-        Do Until p > 1000
+        p = 0
+        Do Until p > Fsum.Length - 1
             Fsum(p) += (OSignal(p)) + Nnoise(Temp1, 0)
             p += 1
         Loop
-        p = 1
-        Do Until p > 1000
+        p = 0
+        Do Until p > Fsum.Length - 1
             SSignal(p) = Fsum(p) / Npass
             p += 1
         Loop
@@ -70,8 +71,8 @@ Module SignalNormalize
         Dim d4 As Double
 
         Do
-            d1 = 2 * (New Random(1)).NextDouble - 1
-            d2 = 2 * (New Random(2)).NextDouble - 1
+            d1 = 2 * Rng.NextDouble - 1
+            d2 = 2 * Rng.NextDouble - 1
             d3 = d1 * d1 + d2 * d2
         Loop While d3 >= 1.0
         factor = Math.Sqrt((-2 * Math.Log(d3)) / d3)
