@@ -37,7 +37,7 @@ Public Class UpdateApp
                 Dim LFiles As List(Of String) = New List(Of String)
                 For Each CurrVer As String In Split(updateFileContent, Chr(13) & Chr(10))
                     Dim vers() As String = CurrVer.Split("~"c)
-                    If vers(0) > My.Application.Info.Version.ToString Then
+                    If IsNewerVersion(vers(0)) Then
                         Dim CurrFiles() As String = vers(1).Split("|"c)
                         For Each cfile As String In CurrFiles
                             If Not LFiles.Contains(cfile) Then LFiles.Add(cfile)
@@ -52,6 +52,7 @@ Public Class UpdateApp
                     'Fisrier log update
                     If File.Exists(updateDir & "\Update.log") Then File.Delete(updateDir & "\Update.log")
                     Dim updLog As StreamWriter = File.CreateText(updateDir & "\Update.log")
+                    Try
                     'Downloadam fiserele de update in directorul specificat
                     For Each ULF As String In LFiles
                         updateDir = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\"
@@ -72,8 +73,10 @@ Public Class UpdateApp
                         FrmUpd.Refresh()
                     Next
                     updLog.Flush()
-                    updLog.Close()
-                    FrmUpd.Dispose()
+                    Finally
+                        updLog.Close()
+                        FrmUpd.Dispose()
+                    End Try
                     If Not File.Exists(My.Application.Info.DirectoryPath & "\RenFiles.exe") Then
                         updateClient.DownloadFile(RemoteURL & "RenFiles.exe", My.Application.Info.DirectoryPath & "\RenFiles.exe")
                     End If
@@ -90,6 +93,13 @@ Public Class UpdateApp
                 newFile = Dir()
             Loop
             Update = False
+        End Try
+    End Function
+    Private Shared Function IsNewerVersion(ByVal remoteVer As String) As Boolean
+        Try
+            Return New Version(remoteVer.Trim()) > My.Application.Info.Version
+        Catch ex As Exception
+            Return remoteVer > My.Application.Info.Version.ToString
         End Try
     End Function
     Public Shared Function IsOS64Bit() As Boolean
