@@ -41,13 +41,14 @@ Public Class frmAddUser
     End Sub
     Private Sub mtxPassword_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles mtxPassword.KeyPress
         Try
-            ' The first keypress while TextChg is False clears the confirmation and disables OK,
-            ' so a changed password has to be typed again.
+            ' Every keypress clears the confirmation and disables OK, so a changed password has
+            ' to be typed again.
             If Not TextChg Then
                 TextChg = True
-                btnOk.Enabled = False
-                mtxRePassword.Text = String.Empty
             End If
+            btnOk.Enabled = False
+            mtxRePassword.Text = String.Empty
+            If Char.IsControl(e.KeyChar) And Asc(e.KeyChar) <> 8 Then e.Handled = True : Exit Sub
             ' The key is handled here instead of by the control. Backspace (code 8) drops the last
             ' character, and any other key is appended only while the text is under 15 characters.
             If Asc(e.KeyChar) = 8 Then
@@ -76,7 +77,7 @@ Public Class frmAddUser
             If Asc(e.KeyChar) = 8 Then
                 If mtxRePassword.Text.Length Then mtxRePassword.Text = mtxRePassword.Text.Remove(mtxRePassword.Text.Length - 1, 1)
             Else
-                If mtxRePassword.Text.Length < 15 Then mtxRePassword.Text += e.KeyChar
+                If mtxRePassword.Text.Length < 15 AndAlso Not Char.IsControl(e.KeyChar) Then mtxRePassword.Text += e.KeyChar
             End If
             ' OK is enabled only when both passwords match and a user name is present.
             If mtxRePassword.Text = mtxPassword.Text And txtUsername.Text <> Nothing Then
