@@ -26,6 +26,8 @@ Partial Public Class frmAdvOpt
             ' The swatch is inset 2 pixels from the top and left and stops 1 pixel above the
             ' item's bottom edge.
             G.FillRectangle(thebrush, oBounds.X + 2, oBounds.Y + 2, 30, oBounds.Height - 3)
+            thefont.Dispose()
+            thebrush.Dispose()
         End If
     End Sub
     Private Sub cmbOTLineColorCalcDist_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbOTLineColorCalcDist.DrawItem
@@ -37,6 +39,8 @@ Partial Public Class frmAdvOpt
             Dim thebrush As Brush = New SolidBrush(Color.FromName(tmpStr))
             G.DrawString(tmpStr, thefont, Brushes.Black, oBounds.X + 35, oBounds.Top)
             G.FillRectangle(thebrush, oBounds.X + 2, oBounds.Y + 2, 30, oBounds.Height - 3)
+            thefont.Dispose()
+            thebrush.Dispose()
         End If
     End Sub
     Private Sub cmbOTLineColorCreateRoute_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbOTLineColorCreateRoute.DrawItem
@@ -48,6 +52,8 @@ Partial Public Class frmAdvOpt
             Dim thebrush As Brush = New SolidBrush(Color.FromName(tmpStr))
             G.DrawString(tmpStr, thefont, Brushes.Black, oBounds.X + 35, oBounds.Top)
             G.FillRectangle(thebrush, oBounds.X + 2, oBounds.Y + 2, 30, oBounds.Height - 3)
+            thefont.Dispose()
+            thebrush.Dispose()
         End If
     End Sub
     Private Sub cmbOPPOILineColor_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbOPPOILineColor.DrawItem
@@ -59,6 +65,8 @@ Partial Public Class frmAdvOpt
             Dim thebrush As Brush = New SolidBrush(Color.FromName(tmpStr))
             G.DrawString(tmpStr, thefont, Brushes.Black, oBounds.X + 35, oBounds.Top)
             G.FillRectangle(thebrush, oBounds.X + 2, oBounds.Y + 2, 30, oBounds.Height - 3)
+            thefont.Dispose()
+            thebrush.Dispose()
         End If
     End Sub
     Private Sub cmbOPPOIEditLineSize_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbOPPOIEditLineColor.DrawItem
@@ -70,6 +78,8 @@ Partial Public Class frmAdvOpt
             Dim thebrush As Brush = New SolidBrush(Color.FromName(tmpStr))
             G.DrawString(tmpStr, thefont, Brushes.Black, oBounds.X + 35, oBounds.Top)
             G.FillRectangle(thebrush, oBounds.X + 2, oBounds.Y + 2, 30, oBounds.Height - 3)
+            thefont.Dispose()
+            thebrush.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -84,6 +94,8 @@ Partial Public Class frmAdvOpt
             Dim thebrush As Brush = New SolidBrush(Color.FromName(tmpStr))
             G.DrawString(tmpStr, thefont, Brushes.Black, oBounds.X + 35, oBounds.Top)
             G.FillRectangle(thebrush, oBounds.X + 2, oBounds.Y + 2, 30, oBounds.Height - 3)
+            thefont.Dispose()
+            thebrush.Dispose()
         End If
     End Sub
 #End Region
@@ -94,10 +106,10 @@ Partial Public Class frmAdvOpt
     Private Sub trbOATextAlphaPC_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trbOATextAlphaPC.Scroll
         ' The label shows the raw TrackBar value, so its scale follows the control's Minimum and
         ' Maximum.
-        lblOATextAlphaPC.Text = "Opacitate:" & trbOATextAlphaPC.Value
+        lblOATextAlphaPC.Text = "Opacitate Text:" & trbOATextAlphaPC.Value
     End Sub
     Private Sub trbOPPOILineAlpha_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trbOPPOIAlpha.Scroll
-        lblOPPOIAlpha.Text = "Opacitate:" & trbOPPOIAlpha.Value
+        lblOPPOIAlpha.Text = "Opacitate PDI:" & trbOPPOIAlpha.Value
     End Sub
     Private Sub trbODTextAlpha_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trbODTextAlpha.Scroll
         lblODTextAlpha.Text = "Opacitate Text:" & trbODTextAlpha.Value
