@@ -16,6 +16,7 @@ Public Class frmChangePass
         If txtOldPassword.Text <> frmMain.Pass Then
             MessageBox.Show("Parola introdusa este gresita.", "Parola Incorecta", MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtOldPassword.Select(0, txtOldPassword.Text.Length)
+            e.Cancel = True
             txtOldPassword.Focus()
         End If
     End Sub
@@ -37,6 +38,7 @@ Public Class frmChangePass
             If Not Valid Then
                 MessageBox.Show(InvalidMessage, "Eroare", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtNewPassword.Select(0, txtNewPassword.Text.Length)
+                e.Cancel = True
                 txtNewPassword.Focus()
                 Exit Sub
             End If
@@ -44,7 +46,7 @@ Public Class frmChangePass
     End Sub
 
     ''' <summary>
-    ''' Every key is handled here. Backspace (code 8) drops the last character, and any other key
+    ''' Every key is handled here. Backspace (code 8) drops the last character, and any other non-control key
     ''' appends at the end, up to 15 characters.
     ''' </summary>
     Private Sub txtNewPassword_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNewPassword.KeyPress
@@ -52,9 +54,10 @@ Public Class frmChangePass
             If txtNewPassword.Text.Length <> 0 Then
                 txtNewPassword.Text = txtNewPassword.Text.Remove(txtNewPassword.Text.Length - 1, 1)
             End If
-        ElseIf txtNewPassword.Text.Length < 15 Then
+        ElseIf txtNewPassword.Text.Length < 15 AndAlso Not Char.IsControl(e.KeyChar) Then
             txtNewPassword.Text += e.KeyChar
         End If
+        btnOk.Enabled = (txtNewPassword.Text = txtNewPasswod2.Text)
         ' Reassigning Text moves the caret, so it is put back at the end.
         txtNewPassword.SelectionStart = txtNewPassword.Text.Length
         ' Stops the box from inserting the key a second time.
@@ -66,10 +69,10 @@ Public Class frmChangePass
             If txtNewPasswod2.Text.Length <> 0 Then
                 txtNewPasswod2.Text = txtNewPasswod2.Text.Remove(txtNewPasswod2.Text.Length - 1, 1)
             End If
-        ElseIf txtNewPasswod2.Text.Length < 15 Then
+        ElseIf txtNewPasswod2.Text.Length < 15 AndAlso Not Char.IsControl(e.KeyChar) Then
             txtNewPasswod2.Text += e.KeyChar
         End If
-        ' The Accept state is set only here, after each key typed in the confirmation box.
+        ' The Accept state is set after each key typed in either new-password box.
         If txtNewPassword.Text = txtNewPasswod2.Text Then
             btnOk.Enabled = True
         Else
