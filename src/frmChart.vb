@@ -54,7 +54,7 @@ Public Class frmChart
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             If SaveGraph(Chart) = True Then MessageBox.Show("Graficul a fost salvat cu succes.", "Salvare Grafic", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        Catch ex As IOException
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException OrElse TypeOf ex Is System.Runtime.InteropServices.ExternalException
             MessageBox.Show("Eroare la salvarea graficului. Va rog reincercati." & vbCrLf & _
                 "Daca problema persista va rog contactati administratorul.", "Eroare Salvare Grafic", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -93,17 +93,17 @@ Public Class frmChart
         SaveFileDialog.RestoreDirectory = True
         If (SaveFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             Dim ImageType As Charting.ChartImageFormat = Charting.ChartImageFormat.Bmp
-            ' The format comes only from how the name ends, compared case-sensitively; any ending
+            ' The format comes only from how the name ends, ignoring case; any ending
             ' not matched below stays Bmp.
-            If SaveFileDialog.FileName.EndsWith("jpg") Then
+            If SaveFileDialog.FileName.EndsWith("jpg", StringComparison.OrdinalIgnoreCase) Then
                 ImageType = Charting.ChartImageFormat.Jpeg
-            ElseIf SaveFileDialog.FileName.EndsWith("emf") Then
+            ElseIf SaveFileDialog.FileName.EndsWith("emf", StringComparison.OrdinalIgnoreCase) Then
                 ImageType = Charting.ChartImageFormat.Emf
-            ElseIf SaveFileDialog.FileName.EndsWith("gif") Then
+            ElseIf SaveFileDialog.FileName.EndsWith("gif", StringComparison.OrdinalIgnoreCase) Then
                 ImageType = Charting.ChartImageFormat.Gif
-            ElseIf SaveFileDialog.FileName.EndsWith("png") Then
+            ElseIf SaveFileDialog.FileName.EndsWith("png", StringComparison.OrdinalIgnoreCase) Then
                 ImageType = Charting.ChartImageFormat.Png
-            ElseIf SaveFileDialog.FileName.EndsWith("tif") Then
+            ElseIf SaveFileDialog.FileName.EndsWith("tif", StringComparison.OrdinalIgnoreCase) Then
                 ImageType = Charting.ChartImageFormat.Tiff
             End If
             ' An IOException from here reaches the handler in btnSave_Click.
@@ -154,6 +154,8 @@ Public Class frmChart
         ' a 650 wide margin gives 650x403.
         Dim destRect As New Rectangle(ev.MarginBounds.X, ev.MarginBounds.Y, ev.MarginBounds.Width, CInt(img.Height * ev.MarginBounds.Width / img.Width))
         ev.Graphics.DrawImage(img, destRect)
+        img.Dispose()
+        ms.Dispose()
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
