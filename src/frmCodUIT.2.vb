@@ -33,6 +33,7 @@ Partial Public Class frmCodUIT
         End Try
     End Sub
     Private Sub dataLoad(ByVal cmdstr As String, Optional ByVal userName As String = Nothing)
+        Dim dtR As MySqlDataReader = Nothing
         Try
             Dim cmd As New MySqlCommand
             cmd.Connection = DBCon
@@ -45,7 +46,6 @@ Partial Public Class frmCodUIT
 
             DBCon.Open()
 
-            Dim dtR As MySqlDataReader
             dtR = cmd.ExecuteReader()
             ' Load adds rows to whatever dt already holds; DataUnload is what empties it.
             dt.Load(dtR)
@@ -75,6 +75,9 @@ Partial Public Class frmCodUIT
             dgvUIT_SelectionChanged(Nothing, Nothing)
         Catch ex As Exception
             frmMain.SendError("cmbCatPDIInc_SelectedIndexChanged", ex)
+        Finally
+            If dtR IsNot Nothing AndAlso Not dtR.IsClosed Then dtR.Close()
+            If DBCon.State <> System.Data.ConnectionState.Closed Then DBCon.Close()
         End Try
     End Sub
     Private Sub DataUnload()
