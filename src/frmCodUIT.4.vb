@@ -111,6 +111,7 @@ Partial Public Class frmCodUIT
                         chkIncarcat.Checked = False
 
                     Case "La Locatie"
+                        chkIncarcat.Checked = False
                         ' Records that the pending map pick belongs to the loading condition (2 is
                         ' used for unloading).
                         tipCerereLoc = 1
@@ -132,6 +133,7 @@ Partial Public Class frmCodUIT
                         frmMain.MainMap.Focus()
 
                     Case "La Adresa de Incarcare"
+                        chkIncarcat.Checked = False
                         If Not String.IsNullOrEmpty(txtAdrIncarcare.Text) Then
                             MessageBox.Show("Se va incerca identificare pe harta a adresei de incarcare." & vbCrLf & "Daca este identificate se va afisa un pin pe harta la locatie," & vbCrLf & "dupa care reveniti la fereastra cu coduri UIT si continuati.", "Selectare locatie descarcare", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                             ' On success the geocoder writes the found position into ptlatlng. The
