@@ -148,6 +148,7 @@ Partial Public Class frmCodUIT
                                 frmMain.markerChoseUITLoc.ToolTip.TextPadding = New Size(5, 5)
                                 frmMain.markerChoseUITLoc.Tag = "IncUITPosCtrl"
                                 frmMain.TempMarkersOverlay.Markers.Add(frmMain.markerChoseUITLoc)
+                                tipCerereLoc = 1
                                 frmMain.bolChoseUITLoc = True
                                 If frmMain.WindowState = FormWindowState.Minimized Then frmMain.WindowState = FormWindowState.Normal
                                 frmMain.MainMap.Position = ptlatlng
@@ -243,6 +244,7 @@ Partial Public Class frmCodUIT
                                 frmMain.markerChoseUITLoc.ToolTip.Font = New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Pixel)
                                 frmMain.markerChoseUITLoc.ToolTip.TextPadding = New Size(5, 5)
                                 frmMain.TempMarkersOverlay.Markers.Add(frmMain.markerChoseUITLoc)
+                                tipCerereLoc = 2
                                 frmMain.bolChoseUITLoc = True
                                 If frmMain.WindowState = FormWindowState.Minimized Then frmMain.WindowState = FormWindowState.Normal
                                 frmMain.MainMap.Position = ptlatlng

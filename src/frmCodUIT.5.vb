@@ -395,11 +395,10 @@ Partial Public Class frmCodUIT
                     ' frmMain.markerChoseUITLoc must be set whenever bolChoseUITLoc is true.
                     ' Otherwise this throws and is reported.
                     ptlatlng = frmMain.markerChoseUITLoc.Position
-                    ' As written, "La Adresa de Incarcare" takes the position whatever
-                    ' tipCerereLoc is. Only "La Locatie" also needs tipCerereLoc = 1.
-                    If (tipCerereLoc = 1 AndAlso cmbTipInc.SelectedItem.ToString = "La Locatie") Or cmbTipInc.SelectedItem.ToString = "La Adresa de Incarcare" Then
+                    ' A location or a found address takes the position only for its own side.
+                    If tipCerereLoc = 1 AndAlso (cmbTipInc.SelectedItem.ToString = "La Locatie" Or cmbTipInc.SelectedItem.ToString = "La Adresa de Incarcare") Then
                         If ptlatlng.IsEmpty Then
-                            cmbPDIInc.SelectedIndex = 0
+                            cmbTipInc.SelectedIndex = 0
                         Else
                             ' F5 keeps five decimals, for example 44.432107 becomes "44.43211". It
                             ' uses the same current culture that CDbl reads back.
@@ -410,7 +409,7 @@ Partial Public Class frmCodUIT
                             chkIncarcat.Checked = False
                         End If
                     End If
-                    If (tipCerereLoc = 2 AndAlso cmbTipDesc.SelectedItem.ToString = "La Locatie") Or cmbTipDesc.SelectedItem.ToString = "La Adresa de Descarcare" Then
+                    If tipCerereLoc = 2 AndAlso (cmbTipDesc.SelectedItem.ToString = "La Locatie" Or cmbTipDesc.SelectedItem.ToString = "La Adresa de Descarcare") Then
                         If ptlatlng.IsEmpty Then
                             cmbTipDesc.SelectedIndex = 0
                         Else
