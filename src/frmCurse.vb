@@ -117,7 +117,7 @@ Public Class frmCurse
                 ' 24 hours after the start day.
                 dtpDataEndTime.MinDate = New DateTime(1753, 1, 1)
                 dtpDataEndTime.MaxDate = New DateTime(9998, 12, 31)
-                dtpDataEndTime.Value = dtpDataEndC.Value.Date.AddMinutes(DefaultTimpCursa)
+                dtpDataEndTime.Value = dtpDataStartC.Value.Date.AddMinutes(DefaultTimpCursa)
                 dtpDataEndTime.MinDate = dtpDataStartC.Value.Date
                 dtpDataEndTime.MaxDate = dtpDataStartC.Value.Date.AddDays(1)
                 ' Time of day read as hours, so 08:30 gives 8.5; numDurata accepts 0 to 24.
@@ -152,7 +152,7 @@ Public Class frmCurse
     End Sub
 
     Private Sub tsmiTimp_Click(sender As Object, e As EventArgs) Handles tsmiTimp.Click
-        dtpDataEndTime.Value = dtpDataStartC.Value + (dtpDataEndC.Value - dtpDataStartC.Value)
+        dtpDataEndTime.Value = dtpDataStartC.Value.Date + (dtpDataEndC.Value - dtpDataStartC.Value)
         dtpDataEndC.Visible = False
         dtpDataEndTime.Visible = True
         numDurata.Visible = False
@@ -161,7 +161,8 @@ Public Class frmCurse
     End Sub
 
     Private Sub tsmiDecimal_Click(sender As Object, e As EventArgs) Handles tsmiDecimal.Click
-        numDurata.Value = (dtpDataEndC.Value - dtpDataStartC.Value).TotalHours
+        Dim ore As Decimal = (dtpDataEndC.Value - dtpDataStartC.Value).TotalHours
+        If ore <= numDurata.Maximum Then numDurata.Value = ore
         dtpDataEndC.Visible = False
         dtpDataEndTime.Visible = False
         numDurata.Visible = True
