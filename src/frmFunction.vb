@@ -34,7 +34,7 @@ Public Class frmFunction
                     ' text.
                     Result = frmMain.ApplyFunction(0, ResCel)
                 Else
-                    Result = frmMain.ApplyFunction(CDbl(txtValue.Text), cmbFunctionText.Text)
+                    Result = frmMain.ApplyFunction(Double.Parse(txtValue.Text, System.Globalization.CultureInfo.InvariantCulture), cmbFunctionText.Text)
                 End If
 
                 If Result.Error Then
