@@ -427,7 +427,7 @@ Partial Public Class frmGPSAdv
 
                 ' A group typed in by hand is added both to this combo and, through frmMain, to
                 ' the other group controls.
-                If Not cmbGroup.Items.Contains(cmbGroup.Text) Then
+                If cmbGroup.Text <> String.Empty AndAlso Not cmbGroup.Items.Contains(cmbGroup.Text) Then
                     cmbGroup.Items.Add(cmbGroup.Text)
                     frmMain.AddGrupToControls(cmbGroup.Text)
                 End If
