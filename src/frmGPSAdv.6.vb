@@ -215,13 +215,16 @@ Partial Public Class frmGPSAdv
                         e.Handled = True
                     Else
                         txtImeiTerminal.Text = tmpLong.ToString
+                        e.Handled = True
                     End If
                 End If
             Case 3
-                Clipboard.Clear()
-                Clipboard.SetText(txtImeiTerminal.SelectedText, TextDataFormat.Text)
+                If txtImeiTerminal.SelectionLength > 0 Then
+                    Clipboard.Clear()
+                    Clipboard.SetText(txtImeiTerminal.SelectedText, TextDataFormat.Text)
+                End If
             Case 24
-                If Not txtImeiTerminal.ReadOnly Then
+                If Not txtImeiTerminal.ReadOnly AndAlso txtImeiTerminal.SelectionLength > 0 Then
                     Clipboard.Clear()
                     Clipboard.SetText(txtImeiTerminal.SelectedText, TextDataFormat.Text)
                     txtImeiTerminal.SelectedText = String.Empty
