@@ -23,16 +23,17 @@ Partial Public Class frmGPSAdv
 
                 aux1 = "Introduceti o descriere noua (max 25 caractere)."
                 aux2 = "Descriere Noua"
-                Dim TextInput As New frmInputBox(aux1, aux2, SelValue)
-                TextInput.txtInputText.AutoCompleteCustomSource = ACollection
-                TextInput.txtInputText.AutoCompleteSource = AutoCompleteSource.CustomSource
-                TextInput.txtInputText.AutoCompleteMode = AutoCompleteMode.SuggestAppend
+                Using TextInput As New frmInputBox(aux1, aux2, SelValue)
+                    TextInput.txtInputText.AutoCompleteCustomSource = ACollection
+                    TextInput.txtInputText.AutoCompleteSource = AutoCompleteSource.CustomSource
+                    TextInput.txtInputText.AutoCompleteMode = AutoCompleteMode.SuggestAppend
 
-                If TextInput.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    SelValue = TextInput.txtInputText.Text
-                Else
-                    Exit Sub
-                End If
+                    If TextInput.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        SelValue = TextInput.txtInputText.Text
+                    Else
+                        Exit Sub
+                    End If
+                End Using
                 'End of Customised input box
 
                 If String.IsNullOrEmpty(SelValue) Then
@@ -164,12 +165,13 @@ DisableDelButton:
             Dim TextError As String = ""
             Do
                 TextValid = True
-                Dim InputDialog As New frmInputBox("Introduceti noua valoare si descriere in formatul: Numar:Descriere", "Introduceti valoarea noua", NewVal)
-                If InputDialog.ShowDialog(Me) = DialogResult.OK Then
-                    NewVal = InputDialog.txtInputText.Text
-                Else
-                    Exit Sub
-                End If
+                Using InputDialog As New frmInputBox("Introduceti noua valoare si descriere in formatul: Numar:Descriere", "Introduceti valoarea noua", NewVal)
+                    If InputDialog.ShowDialog(Me) = DialogResult.OK Then
+                        NewVal = InputDialog.txtInputText.Text
+                    Else
+                        Exit Sub
+                    End If
+                End Using
                 ' A decimal comma is turned into a dot before validation, so "1,5:x" is checked
                 ' and stored as "1.5:x".
                 NewVal = NewVal.Replace(",", ".")
