@@ -121,7 +121,7 @@ Partial Public Class frmMain
                 Do
                     ' The suggestion uses dd.MM.yyyy HH:mm, so TryParse must accept that format
                     ' under the current culture.
-                    Dim DateBox As New frmInputBox("Introduceti data si ora inceperii traseului pentru " & CTTerm.Name, "Data si ora", tmpdate.ToString("dd.MM.yyyy HH:mm"))
+                    Using DateBox As New frmInputBox("Introduceti data si ora inceperii traseului pentru " & CTTerm.Name, "Data si ora", tmpdate.ToString("dd.MM.yyyy HH:mm"))
 
                     If DateBox.ShowDialog(Me) = DialogResult.OK Then
                         tmpInput = DateBox.txtInputText.Text
@@ -130,6 +130,7 @@ Partial Public Class frmMain
 
                         Exit Sub
                     End If
+                    End Using
 
                     ' Empty text leaves tmpDateParsed False, so it counts as invalid.
                     If Not String.IsNullOrEmpty(tmpInput) Then
