@@ -62,7 +62,7 @@ Partial Public Class frmMain
                     If Not String.IsNullOrEmpty(linie) Then
                         If linie.StartsWith("#") Then Continue For
                         Dim coloana = linie.Split(";"c)
-                        If MLL = 0 Then
+                        If PointsIndex = 0 Then
                             'prima linie
                             ArrPIndex = 0
                             TTotalPauza = 0
@@ -116,7 +116,7 @@ Partial Public Class frmMain
                         ' Pause minutes must fit a Byte (0 to 255). A missing third column or a
                         ' larger value throws into the catch.
                         TimeToAdd = Byte.Parse(coloana(2))
-                        If TimeToAdd > 0 Then
+                        If TimeToAdd > 0 AndAlso tempcalculated IsNot Nothing Then
                             'add pause
                             CalcDistMaker = New GMarkerGoogle(tempP, GMarkerGoogleType.yellow_big_pause)
                             CalcDistMaker.ToolTipText = "P" & PointsIndex & "-Pauza " & TimeToAdd & " min" & vbNewLine & tool
@@ -204,7 +204,7 @@ Partial Public Class frmMain
             ' read. The departure is therefore the file's first line, and 255 or more lines
             ' overflow the Byte into the catch.
             Dim curLine As Byte = CByte(0)
-            Dim StrmRdr As New StreamReader(CTFilePath)
+            Using StrmRdr As New StreamReader(CTFilePath)
             Dim Rand As String
             Do
                 Rand = StrmRdr.ReadLine
@@ -252,7 +252,7 @@ Partial Public Class frmMain
                             tempcalculated.Points.Add(tempP)
                         End If
                         TimeToAdd = Byte.Parse(coloana(2))
-                        If TimeToAdd > 0 Then
+                        If TimeToAdd > 0 AndAlso tempcalculated IsNot Nothing Then
                             'add pause
                             CalcDistMaker = New GMarkerGoogle(tempP, GMarkerGoogleType.yellow_big_pause)
                             CalcDistMaker.ToolTipText = "P" & PointsIndex & "-Pauza " & TimeToAdd & " min" & vbNewLine & tool
@@ -282,6 +282,7 @@ Partial Public Class frmMain
                 curLine += 1
             Loop Until Rand Is Nothing
             StrmRdr.Close()
+            End Using
             MainMap.ZoomAndCenterRoute(CalcDistRoute)
             Dim tmpDate = ResetSec(CTLastDate)
             TimeToAdd = 1
@@ -389,7 +390,7 @@ Partial Public Class frmMain
                         tempcalculated.Points.Add(tempP)
                     End If
                     TimeToAdd = Byte.Parse(coloana(2))
-                    If TimeToAdd > 0 Then
+                    If TimeToAdd > 0 AndAlso tempcalculated IsNot Nothing Then
                         'add pause
                         CalcDistMaker = New GMarkerGoogle(tempP, GMarkerGoogleType.yellow_big_pause)
                         CalcDistMaker.ToolTipText = "P" & PointsIndex & "-Pauza " & TimeToAdd & " min" & vbNewLine & tool
