@@ -374,7 +374,7 @@ Partial Public Class frmMain
                 btnTRStop_Click(Nothing, Nothing)
             Else
                 lstTPoints.SelectedIndex += PlayDir
-                If lstTPoints.SelectedItem.ToString.Contains("Stationare") Then tmrHP.Interval = 2000
+                If lstTPoints.SelectedIndex <> -1 AndAlso lstTPoints.SelectedItem.ToString.Contains("Stationare") Then tmrHP.Interval = 2000
                 ' The list stays disabled during playback so clicks cannot move the position.
                 lstTPoints.Enabled = False
             End If
@@ -437,6 +437,7 @@ Partial Public Class frmMain
                 btnTRStop.Enabled = True
 
                 tmrHP.Interval = 500
+                PlayDir = 1
                 TempTmrInterval = tmrHP.Interval
                 tmrHP.Enabled = True
                 btnTRPlay.Image = My.Resources.Pause
