@@ -55,6 +55,7 @@ Partial Public Class frmMain
         ' Resetting these makes the next polygon point start a new vertex list and the next
         ' FinPOIPoly build a new midpoint marker.
         PolyPoints = Nothing
+        If MidMarker IsNot Nothing Then ObjectsOverlay.Markers.Remove(MidMarker)
         MidMarker = Nothing
     End Sub
 
