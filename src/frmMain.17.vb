@@ -64,7 +64,7 @@ Partial Public Class frmMain
             Dim NeedToRemove As Boolean
             Do
                 NeedToRemove = False
-                For i As UInt16 = 0 To POIPolyOverlay.Markers.Count - 1
+                For i As Integer = 0 To POIPolyOverlay.Markers.Count - 1
                     Dim tmpMarkerPOIPoly As GMapMarkerPOIPoly = CType(POIPolyOverlay.Markers.Item(i), GMapMarkerPOIPoly)
                     If tmpMarkerPOIPoly.IdPolygon = Polygon.Id Then
                         POIPolyOverlay.Markers.Remove(tmpMarkerPOIPoly)
@@ -237,12 +237,13 @@ Partial Public Class frmMain
 
     Private Sub btnOSendMsg_Click(sender As Object, e As EventArgs)
         Try
-            Dim frmMessage As New frmMessage
-            If frmMessage.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ' The record is "SMA|" followed by the user, "-" and the text. Empty text is not
-                ' sent.
-                If Not String.IsNullOrEmpty(frmMessage.txtMessage.Text) Then SendMessage("SMA|" & User & "-" & frmMessage.txtMessage.Text & "`~")
-            End If
+            Using frmMessage As New frmMessage
+                If frmMessage.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    ' The record is "SMA|" followed by the user, "-" and the text. Empty text is not
+                    ' sent.
+                    If Not String.IsNullOrEmpty(frmMessage.txtMessage.Text) Then SendMessage("SMA|" & User & "-" & frmMessage.txtMessage.Text & "`~")
+                End If
+            End Using
         Catch exp As Exception
             SendError("btnOSendMsg_Click", exp)
         End Try
@@ -299,7 +300,7 @@ Partial Public Class frmMain
             frmAdvOpt.chkOCRemeberPass.Checked = chkORemeberPass.Checked
             frmAdvOpt.chkOCAutoLogin.Checked = chkOAutoLogin.Checked
             frmAdvOpt.cmbOCLanguage.DataSource = System.Enum.GetValues(GetType(MyLanguageType))
-            frmAdvOpt.cmbOCLanguage.SelectedItem = Language.ToString()
+            frmAdvOpt.cmbOCLanguage.SelectedItem = Language
             frmAdvOpt.chkOCAutoUpdate.Checked = AutoUpdate
             If IsConnected Then frmAdvOpt.btnOCUpdateNow.Enabled = True
 
