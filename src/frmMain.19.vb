@@ -201,7 +201,9 @@ Partial Public Class frmMain
                 MsgBoxPort = New frmInputBox("Introduceti noul nume (3-15 caractere).", "Nume Nou Utilizator", textin)
                 If MsgBoxPort.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     textin = MsgBoxPort.txtInputText.Text
+                    MsgBoxPort.Dispose()
                 Else
+                    MsgBoxPort.Dispose()
                     Exit Sub
                 End If
                 If String.IsNullOrEmpty(textin) Then
