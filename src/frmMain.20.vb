@@ -355,9 +355,9 @@ Partial Public Class frmMain
             If lstAPPOIs.SelectedIndex > -1 Then
                 Dim i_lck As Boolean
                 For Each mk As GMapMarkerCircle In POICircleOverlay.Markers
-                    ' Markers match on tooltip prefix, polygons on exact name. A polygon match
+                    ' Markers and polygons match on exact name. A polygon match
                     ' overrides the lock and position taken from a marker.
-                    If mk.ToolTipText.StartsWith(lstAPPOIs.SelectedItem) Then
+                    If mk.Name = lstAPPOIs.SelectedItem Then
                         i_lck = mk.Lock
                         MainMap.Position = mk.Position
                         Exit For
