@@ -17,12 +17,12 @@ Partial Public Class frmMain
             ' The loop exits right after removing the marker, so enumeration never continues over
             ' the modified collection.
             For Each Marker As GMapMarkerCircle In POICircleOverlay.Markers
-                If Marker.ToolTipText = lstAPPOIs.SelectedItem Then
+                If Marker.Name = lstAPPOIs.SelectedItem Then
                     POICircleOverlay.Markers.Remove(Marker)
                     ' Every message ends with "`~", and fields are separated by "|". ForbidChar
                     ' keeps these characters out of user text.
                     SendMessage("DPC|" & CType(Marker.Id, String) & "`~")
-                    lstAPPOIs.Items.Remove(Marker.ToolTipText.ToString)
+                    lstAPPOIs.Items.Remove(Marker.Name)
                     POICategoryRefresh()
                     Exit Sub
                 End If
@@ -163,7 +163,7 @@ Partial Public Class frmMain
             ' the category handler, do not.
             If txtAPPFiltru.Focused Then
                 tmrPDIBucket.Enabled = True
-                cmbAPCategorii.SelectedIndex = 1
+                cmbAPCategorii.SelectedIndex = -1
             End If
         Catch ex As Exception
             SendError("txtAPPFiltru_TextChanged", ex)
