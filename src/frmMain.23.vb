@@ -194,8 +194,9 @@ Partial Public Class frmMain
                 If crtday < ReportsRecords(j).DateTime.Date Or j = lastindex Then
                     ' lastengstate is the engine state seen at the previous record, so a record's
                     ' distance counts only if the engine was running before it. It starts True so
-                    ' the first record always counts.
-                    If lastengstate Then sum += ReportsRecords(j).GetIOValue(DVCons)
+                    ' the first record always counts. A record closing a gap day again is not
+                    ' counted twice.
+                    If lastengstate AndAlso (j = 0 OrElse j <> rindex) Then sum += ReportsRecords(j).GetIOValue(DVCons)
                     i = retvalue.dgvRep.Rows.Add()
                     retvalue.dgvRep.Rows(i).Cells("Data").Value = crtday.Date.ToString("dd.MM.yyyy")
                     retvalue.dgvRep.Rows(i).Cells("Zi").Value = GetRomDayOfWeek(crtday.DayOfWeek).ToString
@@ -326,19 +327,19 @@ Partial Public Class frmMain
                     totalfuel = 0
                     totaltime += traveltime
 
+                    ' The closing record is the start point for the next day's FMS distance and
+                    ' fuel deltas, so that record is shared by both days.
+                    rindex = j
                     If AssumeLastPosition Then
                         crtday = crtday.AddDays(1)
                         ' When the next record is more than one day ahead, j steps back so that
                         ' Next lands on the same record again. The record then closes the
-                        ' following day too, so every day in a gap gets its own row. rindex is
-                        ' left one before that record.
+                        ' following day too, so every day in a gap gets its own row. rindex
+                        ' stays on that record, so gap days get no distance or fuel.
                         If ReportsRecords(j).DateTime.Date > crtday Then j = IIf(j > 0, j - 1, 0) 'recount previous day
                     Else
                         crtday = ReportsRecords(j).DateTime.Date
                     End If
-                    ' The closing record is the start point for the next day's FMS distance and
-                    ' fuel deltas, so that record is shared by both days.
-                    rindex = j
                 Else
                     If lastengstate Then sum += ReportsRecords(j).GetIOValue(DVCons)
                 End If
@@ -376,11 +377,11 @@ Partial Public Class frmMain
                 retvalue.dgvRep.Rows(i).Cells("Consum").Value = TotFuel.ToString("F2")
                 If Args.Terminal.TipNorma = 1 Then 'pe km
                     retvalue.dgvRep.Rows(i).Cells("ConsumKm").Value = Args.Terminal.ConsumMediuNorm.ToString("F2")
-                    retvalue.dgvRep.Rows(i).Cells("ConsumOra").Value = (TotFuel / totaltime.TotalHours).ToString("F2")
+                    retvalue.dgvRep.Rows(i).Cells("ConsumOra").Value = If(totaltime.TotalHours > 0, (TotFuel / totaltime.TotalHours).ToString("F2"), 0.ToString("F2"))
                 ElseIf Args.Terminal.TipNorma = 2 Then 'pe ora
                     totalfuel = traveltime.TotalHours * Args.Terminal.ConsumMediuNorm
                     retvalue.dgvRep.Rows(i).Cells("ConsumOra").Value = Args.Terminal.ConsumMediuNorm.ToString("F2")
-                    retvalue.dgvRep.Rows(i).Cells("ConsumKm").Value = (TotFuel / totaltracks * 100).ToString("F2")
+                    retvalue.dgvRep.Rows(i).Cells("ConsumKm").Value = If(totaltracks > 0, (TotFuel / totaltracks * 100).ToString("F2"), 0.ToString("F2"))
                 End If
             End If
             retvalue.dgvRep.Rows(i).Cells("TFunc").Value = TSShort(totaltime)
