@@ -358,6 +358,9 @@ Partial Public Class frmMain
                                         ElseIf oraSfarsit >= OraStartNightProg And oraSfarsit <= OraEndNightProg Then
                                             'sfarsit in timpul programului de noapte
                                             SumTimeProgNight += oraSfarsit - OraStartNightProg
+                                        ElseIf oraIni < OraStartNightProg And oraSfarsit > OraEndNightProg Then
+                                            'acopera tot programul de noapte
+                                            SumTimeProgNight += OraEndNightProg - OraStartNightProg
                                         End If
                                     Else
                                         'program care se termina a doua zi
