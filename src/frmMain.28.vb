@@ -196,7 +196,7 @@ Partial Public Class frmMain
                 ReportsRecords(0).DateTime = Args.DataFrom
             End If
             If Args.DataTo - ReportsRecords(ReportsRecords.Length - 1).DateTime < New TimeSpan(1, 0, 0) Then
-                ReportsRecords(0).DateTime = Args.DataFrom
+                ReportsRecords(ReportsRecords.Length - 1).DateTime = Args.DataTo
             End If
             Dim DT() As DataRaportLucrari = DataToRapLucrari(ReportsRecords, Args.Terminal, Args.POICat)
             If DT Is Nothing Then
