@@ -78,9 +78,10 @@ Partial Public Class frmMain
     Private Sub cmbRReportType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbRReportType.SelectedIndexChanged
         Try
             If cmbRReportType.SelectedIndex = -1 Then
-                btnRMakeReport.Enabled = True
+                btnRMakeReport.Enabled = False
                 Exit Sub
             End If
+            If cmbRTerminals.SelectedIndex > -1 And IsConnected Then btnRMakeReport.Enabled = True Else btnRMakeReport.Enabled = False
             ' Items hold ReportType names as added by ComboCompleteReportsTypes, so Enum.Parse
             ' gets back the value.
             Dim RType As ReportType = CType([Enum].Parse(GetType(ReportType), CStr(cmbRReportType.SelectedItem)), ReportType)
