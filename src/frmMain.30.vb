@@ -374,6 +374,7 @@ Partial Public Class frmMain
 
             TFTemp(Count).Data = CurDate
             TFTemp(Count).z = RoundTSSec(GetFMSTotalHours(ReportsRecords(CurRecord), ReportsRecords(Upper), Terminal))
+            TFTemp(Count).LocatiePos = CurLocatie
 
             Work = TFTemp
 
