@@ -389,7 +389,6 @@ Partial Public Class frmMain
                     Rep.dgvRep.Rows(IndexRow).DefaultCellStyle.Font = FontBold
                     Rep.dgvRep.Rows(IndexRow).Cells("Functionare").Value = "Prestator:"
                     Rep.dgvRep.Rows(IndexRow).Cells("Locatie").Value = "Sef Baza:"
-                    Rep.dgvRep.Rows(IndexRow).Cells("Locatie").Value = "Beneficiar:"
                     IndexRow = Rep.dgvRep.Rows.Add
                     Rep.dgvRep.Rows(IndexRow).DefaultCellStyle.Font = FontBold
                     Rep.dgvRep.Rows(IndexRow).Cells("Functionare").Value = InfoDN.SefFirma
