@@ -216,6 +216,7 @@ Partial Public Class frmMain
                                     Dim val As FunctionResult
                                     If IOitem.FunctionText.ToLower = "viteza" Then
                                         val.Result = Record.Speed
+                                        GetCustomValueOrDesc = CStr(val.Result)
                                     Else
                                         val = ApplyFunction(IOElem.Value, IOitem.FunctionText)
                                         If Not val.Error Then
@@ -324,6 +325,9 @@ Partial Public Class frmMain
             End While
             ApplyFunction = ApplyFunction(Value, FunctionText)
         Catch ex As Exception
+            ApplyFunction.Result = 0
+            ApplyFunction.Error = True
+            ApplyFunction.ErrorDescription = "Error"
             SendError("ApplyFunction", ex)
         End Try
     End Function
@@ -585,9 +589,9 @@ Partial Public Class frmMain
                         ResultCount += 1UI
                     Else
                         ReDim Preserve Result(ResultCount)
-                        ' The first record of the new day still adds its distance to the previous
-                        ' day's segment.
-                        LastValidPoint.Distance += Records(idx).GetIOValue(DistanceId)
+                        ' The first record of the new day adds its distance to the previous day's
+                        ' segment, unless it is moving with the engine on and the new segment counts it.
+                        If Records(idx).Speed = 0 OrElse Not EngineRun(Terminal, Records(idx)) Then LastValidPoint.Distance += Records(idx).GetIOValue(DistanceId)
                         ' Applies the percentage correction: 12000 with IndCorOdo 5 gives 12000 ×
                         ' 1.05 = 12600. CUInt rounds to a whole number, and the total is cleared
                         ' after each write, so the factor applies once per segment.
