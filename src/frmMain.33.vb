@@ -78,9 +78,11 @@ Partial Public Class frmMain
                     Else
                         ReDim Preserve ret(NoOfPoints)
                         ' The first record of the new day adds its own IO value to the closing
-                        ' trip. IndCorOdo is a percent correction: 1000 with IndCorOdo 5 gives
-                        ' 1050.
-                        ptRun.Distance += Records(i).GetIOValue(ioName)
+                        ' trip unless the new trip counts it below. IndCorOdo is a percent
+                        ' correction: 1000 with IndCorOdo 5 gives 1050.
+                        If Not (Records(i).Speed > 0 AndAlso EngineRun(Terminal, Records(i))) Then
+                            ptRun.Distance += Records(i).GetIOValue(ioName)
+                        End If
                         ptRun.Distance = ptRun.Distance * ((100 + Terminal.IndCorOdo) / 100)
 
                         ret(NoOfPoints) = ptRun
@@ -589,9 +591,9 @@ Partial Public Class frmMain
                                 While True
                                     dist += Records(counter).GetIOValue(ioName)
                                     counter += 1
-                                    ' With >= the sum stops before the last record's value is
-                                    ' added.
-                                    If dist > minDistance OrElse counter >= Records.Length - 1 OrElse Records(counter).DateTime - Records(i).DateTime >= minStand Then
+                                    ' The bounds test ends the sum once the last record's value
+                                    ' is added.
+                                    If dist > minDistance OrElse counter > Records.Length - 1 OrElse Records(counter).DateTime - Records(i).DateTime >= minStand Then
                                         Exit While
                                     End If
                                 End While
