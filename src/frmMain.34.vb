@@ -450,6 +450,14 @@ Partial Public Class frmMain
                     FPsIndex += 1
                     tmpCleanStand = 1
                     tmpDistance = Distanta
+                    If TripFound Then
+                        ReDim Preserve FPs(FPsIndex)
+                        FPs(FPsIndex).AVL = LastPoint
+                        FPs(FPsIndex).StandTime = ReportRecords(i).DateTime - LastPoint.DateTime
+                        FPs(FPsIndex).NoPoz = tmpCleanStand
+                        FPs(FPsIndex).Distance = tmpDistance
+                        FPsIndex += 1
+                    End If
                 ElseIf Distanta > Terminal.MinDistance Or TripFound Then
                     If ReportRecords(i).DateTime - LastPoint.DateTime < New TimeSpan(0, Terminal.MinStand, 0) Then tmpCleanStand = 1
                     ReDim Preserve FPs(FPsIndex)
