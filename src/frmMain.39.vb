@@ -58,7 +58,7 @@ Partial Public Class frmMain
         End If
 
         If Text.Contains("CS") Then
-            judet = Text.Replace("CS", "Caransebes")
+            judet = Text.Replace("CS", "Carans Severin")
             Return judet
         End If
 
@@ -408,7 +408,8 @@ Partial Public Class frmMain
         Dim UpdateURL As String = If(Environment.GetEnvironmentVariable("GFM_UPDATE_URL"), "http://www.updates.example/update/" & appName & "/" & forTest)
         Dim LastVerNr As String = UpdateApp.LastUpdateVer(UpdateURL)
 
-        If LastVerNr > My.Application.Info.Version.ToString Then
+        Dim lastVer As System.Version = Nothing
+        If System.Version.TryParse(LastVerNr, lastVer) AndAlso lastVer > My.Application.Info.Version Then
             'versiune noua
             If MsgBox("Exista actualizari ale aplicatiei GPS Fleet Monitor." &
                       vbNewLine & "Versiunea cea mai noua este " & LastVerNr &
@@ -652,6 +653,7 @@ Partial Public Class frmMain
         If dtpAEDataExp.Focused Then
             If dtpAEDataExp.Value.Date <> tmpDateDoc Then
                 DocModify()
+                tmpDateDoc = dtpAEDataExp.Value.Date
             End If
         End If
     End Sub
