@@ -43,9 +43,10 @@ Partial Public Class frmMain
 
     Private Function NewConnectedSocket() As Socket
         Dim newSckClient As Socket = Nothing
+        Dim sckClientTemp As Socket = Nothing
 
         Try
-            Dim sckClientTemp As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+            sckClientTemp = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             Dim lstrIP As IPAddress
             For Each lstrIP In Dns.GetHostEntry(cmbOLoginServer.Text).AddressList
                 If lstrIP.AddressFamily = AddressFamily.InterNetwork Then
@@ -74,6 +75,10 @@ Partial Public Class frmMain
             tsslblconnected.Text = "Eroare Conectare"
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Eroare Conectare", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            tsslblconnected.Text = "Eroare Conectare"
+        Finally
+            If newSckClient Is Nothing AndAlso sckClientTemp IsNot Nothing Then sckClientTemp.Close()
         End Try
 
         Return newSckClient
@@ -110,8 +115,8 @@ Partial Public Class frmMain
             If Not sckClient Is Nothing Then
                 If sckClient.Connected Then
                     sckClient.Shutdown(SocketShutdown.Both)
-                    sckClient.Close(3)
                 End If
+                sckClient.Close(3)
                 sckClient = Nothing
             End If
 
