@@ -116,13 +116,15 @@ Partial Public Class frmMain
                             If Not odoID = Nothing Then
                                 Dim odoIO As Int64 = GetLastAVLRec(term.Id).AVLRec.GetIOValue(odoID)
                                 If odoIO = 0 Then
-                                    Exit Sub
+                                    Continue For
                                 End If
                                 Dim ElemFunc As String = GetIOElemFunction(odoID, term.Id)
                                 Dim BKM As FunctionResult = ApplyFunction(odoIO, ElemFunc)
                                 Dim IntKM As Integer
                                 If BKM.Error = False Then
                                     IntKM = Math.Floor(BKM.Result)
+                                Else
+                                    Continue For
                                 End If
 
                                 Dim kmDiff As Integer = ev.KmExpira - IntKM
@@ -493,7 +495,7 @@ Partial Public Class frmMain
 
     Private Sub tsmiSuspendTerm_Click(sender As Object, e As EventArgs) Handles tsmiSuspendTerm.Click
         Dim sqlCmd As String = "CREATE TABLE IF NOT EXISTS y2025.terminal_" & tmpMarkerTerminalClick.IdTerminal & "_data LIKE gfm.terminal_data_model;" & vbCrLf &
-            "INSERT IGNORE INTO y2025.terminal_" & tmpMarkerTerminalClick.IdTerminal & "_data SELECT * FROM gfm.terminal_" & tmpMarkerTerminalClick.IdTerminal & "_data  WHERE `date` <= '2024-01-01 00:00:00' - INTERVAL 2 HOUR;" & vbCrLf &
+            "INSERT IGNORE INTO y2025.terminal_" & tmpMarkerTerminalClick.IdTerminal & "_data SELECT * FROM gfm.terminal_" & tmpMarkerTerminalClick.IdTerminal & "_data;" & vbCrLf &
             "DROP TABLE terminal_" & tmpMarkerTerminalClick.IdTerminal & "_data;" & vbCrLf &
             "UPDATE terminals SET na = 1, `lock` = 1, ht = 1 WHERE id = " & tmpMarkerTerminalClick.IdTerminal & ";" & vbCrLf &
             "UPDATE terminals SET `data_susped`='" & Now.ToString("yyyy-MM-dd") & "' WHERE id = " & tmpMarkerTerminalClick.IdTerminal & ";"
