@@ -142,7 +142,6 @@ Partial Public Class frmMain
             CurrentMarkerTerminal.ToolTipText = MySplit(3)
             CurrentMarkerTerminal.ToolTip.TextPadding = New Size(5, 4)
             CurrentMarkerTerminal.ToolTip.Font = New Font(FontFamily.GenericSansSerif, 14, FontStyle.Bold, GraphicsUnit.Pixel)
-            TerminalsOverlay.Markers.Add(CurrentMarkerTerminal)
 
             Dim IdTerm() As UShort = Nothing
             ' Field 6 must hold at least one ";"-separated number. Example: "3;7;12" becomes {3,
@@ -192,6 +191,7 @@ Partial Public Class frmMain
 
 
             MyTerminalsList.Add(CUInt(MySplit(1)), CLng(MySplit(2)), MySplit(3), IdType, CByte(MySplit(5)), IdTerm, group, MySplit(8), MySplit(9), CUShort(MySplit(10)), CByte(MySplit(11)), CUShort(MySplit(12)), CUShort(MySplit(13)), Single.Parse(MySplit(14), EnUsCulture), CUShort(MySplit(15)), Single.Parse(MySplit(16), EnUsCulture), CUShort(MySplit(17)), Single.Parse(MySplit(18), EnUsCulture), CUShort(MySplit(19)), CUShort(MySplit(20)), CByte(MySplit(21)), CByte(MySplit(22)), CUShort(MySplit(23)), Single.Parse(MySplit(24), EnUsCulture), CByte(MySplit(25)), IdPOI, CBool(MySplit(27)), MySplit(28), CByte(MySplit(29)), IdRS232, MySplit(31))
+            TerminalsOverlay.Markers.Add(CurrentMarkerTerminal)
 
             cmbTHTerminals.Items.Add(MySplit(3))
             cmbTTerminals.Items.Add(MySplit(3))
@@ -204,7 +204,7 @@ Partial Public Class frmMain
                 If cmbAUShowGroup.SelectedIndex = 0 Or cmbAUShowGroup.SelectedItem = group Then
                     clbAUVisTerm.Items.Add(MySplit(3), False)
                 End If
-                If cmbAUShowGroup.SelectedIndex = 0 Or cmbAUShowGroup.SelectedItem = group Then
+                If cmbAEShowGroup.SelectedIndex = 0 Or cmbAEShowGroup.SelectedItem = group Then
                     lstAETerminals.Items.Add(MySplit(3))
                 End If
             End If
