@@ -478,6 +478,7 @@ Partial Public Class frmMain
             'remove topmost
             Me.TopMost = False
         Catch ex As Exception
+            Me.TopMost = False
             SendError("frmMain_Load", ex)
         End Try
     End Sub
@@ -488,7 +489,7 @@ Partial Public Class frmMain
             'auto login
             If RemeberPass AndAlso Autologin Then Login()
             'what is new
-            If Version < My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor Then ShowWhatIsNew = True
+            If IsOlderVersion(Version) Then ShowWhatIsNew = True
             If ShowWhatIsNew Then
                 Dim frmWhatIsNew As New frmNewFeatures
                 frmWhatIsNew.ShowDialog()
@@ -500,6 +501,13 @@ Partial Public Class frmMain
             SendError("frmMain_Shown", ex)
         End Try
     End Sub
+
+    'True when the saved version is older than the running major.minor
+    Private Function IsOlderVersion(ByVal savedVersion As String) As Boolean
+        Dim saved As System.Version = Nothing
+        If Not System.Version.TryParse(savedVersion, saved) Then Return True
+        Return saved < New System.Version(My.Application.Info.Version.Major, My.Application.Info.Version.Minor)
+    End Function
 
     'Form Closing - Save Registry Settings
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
