@@ -288,9 +288,9 @@ Partial Public Class frmMain
                     tsslblMod.Text = "Varinta " & AlgorithmVer
                 End If
                 tsslblMod.Invalidate()
-                If e.KeyCode = Keys.Escape AndAlso PozKmSel IsNot Nothing Then  'UnSelect Km
-                    PozKmSel = Nothing
-                End If
+            End If
+            If e.KeyCode = Keys.Escape AndAlso PozKmSel IsNot Nothing Then  'UnSelect Km
+                PozKmSel = Nothing
             End If
         Catch ex As Exception
             SendError("frmMain_KeyDown", ex)
@@ -388,7 +388,7 @@ Partial Public Class frmMain
 
     Private Sub FindPDIPK()
         Try
-            Dim input As New frmInputBox("Introduceti textul pentru cautare punct de interes sau drum.", "Cautare PDI", LastPDIKmSearch)
+            Using input As New frmInputBox("Introduceti textul pentru cautare punct de interes sau drum.", "Cautare PDI", LastPDIKmSearch)
             input.txtInputText.AutoCompleteCustomSource = AutoCompletePDI
             input.txtInputText.AutoCompleteSource = AutoCompleteSource.CustomSource
             input.txtInputText.AutoCompleteMode = AutoCompleteMode.SuggestAppend
@@ -422,6 +422,7 @@ Partial Public Class frmMain
                     End If
                 Next
             End If
+            End Using
         Catch ex As Exception
             SendError("FindPDIPK", ex)
         End Try
