@@ -221,10 +221,10 @@ Partial Public Class frmMain
                         'Modificam pozitia punctului in mod echivalent atat la Maker cat si la Poligon
                         PoligonToEdit.Points.Item(POIPolyPointIndex) = NewPointLatLng
                         MarkerToMove.Position = NewPointLatLng
-                        MainMap.Refresh()
                         ' Changing Points does not move the drawn shape by itself. The polygon's
                         ' local pixel positions are recalculated from the new coordinates.
                         MainMap.UpdatePolygonLocalPosition(PoligonToEdit)
+                        MainMap.Refresh()
                     End If
                 End If
             End If
@@ -425,6 +425,7 @@ Partial Public Class frmMain
             ' This runs for any button while a polygon is being edited. Only a left press sets
             ' MouseIsDown, which lets MouseMove drag the point.
             If bolEditPOIPolyMode Then
+                If e.Button = Windows.Forms.MouseButtons.Left Then MarkerToMove = Nothing
                 For Each KeyMarker As GMapMarkerPOIPoly In POIPolyOverlay.Markers
                     If KeyMarker.IsMouseOver Then
                         MarkerToMove = KeyMarker
