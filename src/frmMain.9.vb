@@ -263,9 +263,10 @@ Partial Public Class frmMain
                             End If
 
                             ' Shift-click makes a pause point. The dialog repeats until the text
-                            ' parses as a Single. The value stays in TimeToAdd and becomes the
+                            ' parses as a Single or is cancelled, which makes a normal point. The value stays in TimeToAdd and becomes the
                             ' default shown next time.
-                            If My.Computer.Keyboard.ShiftKeyDown Then
+                            Dim isPause As Boolean = route IsNot Nothing AndAlso My.Computer.Keyboard.ShiftKeyDown
+                            If isPause Then
                                 Dim tmpBool As Boolean
                                 Do
                                     Dim strText As String = "Introduceti minutele de pauza"
@@ -274,8 +275,13 @@ Partial Public Class frmMain
                                     Dim newInputBox As frmInputBox = New frmInputBox(strText, strTitle, CStr(TimeToAdd))
                                     If newInputBox.ShowDialog(Me) = DialogResult.OK Then
                                         tmpBool = Single.TryParse(newInputBox.txtInputText.Text, TimeToAdd)
+                                    Else
+                                        isPause = False
+                                        Exit Do
                                     End If
                                 Loop While Not tmpBool
+                            End If
+                            If isPause Then
                                 CalcDistMaker = New GMarkerGoogle(currAnchor, GMarkerGoogleType.yellow_big_pause)
                                 CalcDistMaker.ToolTipText = "P" & PointsIndex & "-Pauza " & TimeToAdd & " min" & vbCrLf & distString
                                 CalcDistMaker.Tag = TimeToAdd
