@@ -42,6 +42,10 @@ Partial Public Class frmMain
             ' CByte(-1) throw, which ends in the catch.
             For jj As Byte = 0 To CByte(Args.Terminal.IOStilC.Length - 1)
                 Dim IOArr() As IOValueName = Nothing
+                found = False
+                DCode = String.Empty
+                BestBin = 0
+                BestD4 = 0
                 ''****Search in  CustomIOArray
                 If CustomIOArray IsNot Nothing Then
                     ' A custom definition for this terminal takes priority over the common one.
@@ -156,13 +160,14 @@ Partial Public Class frmMain
                         FormChart.Chart.Series(jj).Points(j).ToolTip = ValAr(j)
                         ' The "P" format multiplies by 100, so 0.25 shows as 25.00 % in the
                         ' current culture's style.
-                        FormChart.Chart.Series(jj).Points(j).Label = (ValAr(j)/maxIndex).ToString("P")
+                        FormChart.Chart.Series(jj).Points(j).Label = (ValAr(j)/(maxIndex + 1)).ToString("P")
                         FormChart.Chart.Series(jj).Points(j).AxisLabel = xv
                     Next
                 Else
                     Dim ioValue As Double
                     Dim IOMax, IOMin As Double
                     Dim Values(ReportsRecords.Length - 1) As Double
+                    Dim Seeded As Boolean = False
                     IOMin = ReportsRecords(0).GetIOValue(Args.Terminal.IOStilC(jj))
                     IOMax = ReportsRecords(0).GetIOValue(Args.Terminal.IOStilC(jj))
                     ' Candidate bin widths, tried in this order.
@@ -188,6 +193,11 @@ Partial Public Class frmMain
                                     IOMax = ioValue
                                 End If
                             End If
+                            If Not Seeded Then
+                                IOMin = ioValue
+                                IOMax = ioValue
+                                Seeded = True
+                            End If
                             Values(i) = ioValue
                             IOMin = Min(IOMin, ioValue)
                             IOMax = Max(IOMax, ioValue)
@@ -195,17 +205,16 @@ Partial Public Class frmMain
                     Next
 
                     ' Round the range outward to multiples of 10. Min 37 and max 142 become 30 and
-                    ' 150, so Differ is 120. Truncate goes toward zero, so -37 becomes -30.
-                    IOMin = Truncate(IOMin/10)*10
+                    ' 150, so Differ is 120. Floor goes downward, so -37 becomes -40.
+                    IOMin = Floor(IOMin/10)*10
                     IOMax = Ceiling(IOMax/10)*10
                     Dim Differ As Integer = IOMax - IOMin
                     ' Try the widths in this order and stop at the first one giving 10 to 20 bins.
-                    ' Differ 120 with width 10 gives 12 bins and stops at once. The
-                    ' Double-to-UInteger assignment rounds half to even, so 30 / 50 = 0.6 becomes
-                    ' 1.
+                    ' Differ 120 with width 10 gives 12 bins and stops at once. The count is taken
+                    ' upward, so 30 / 50 = 0.6 gives 1.
                     For i As Integer = 0 To MetodeCalc.Length - 1
                         MaxWhithD4 = MetodeCalc(i)
-                        MaxWhithBin = Differ/MaxWhithD4
+                        MaxWhithBin = Ceiling(Differ/MaxWhithD4)
                         If MaxWhithBin <= 10 Then
                             If MaxWhithBin > BestBin Then
                                 BestBin = MaxWhithBin
@@ -214,12 +223,12 @@ Partial Public Class frmMain
                         End If
                         If (MaxWhithBin <= 20 And MaxWhithBin >= 10) Then Exit For
                     Next
-                    ' No width gave a usable count, so fall back to the largest count of at most
-                    ' 10 seen above. Differ 30 ends with 2500 giving 0, and falls back to 3 bins
-                    ' of width 10.
-                    If MaxWhithBin = 0 Then
-                        MaxWhithBin = BestBin
-                        MaxWhithD4 = BestD4
+                    ' No width gave a better count, so fall back to the largest count of at most
+                    ' 10 seen above. Differ 30 ends with 2500 giving 1, and falls back to 3 bins
+                    ' of width 10; Differ 0 gives one bin of width 10.
+                    If MaxWhithBin <= BestBin Then
+                        MaxWhithBin = Max(BestBin, 1)
+                        MaxWhithD4 = Max(BestD4, MetodeCalc(0))
                     End If
                     ' In VB this is an upper bound, so there are MaxWhithBin + 1 slots, indexed 0
                     ' to MaxWhithBin.
@@ -227,9 +236,11 @@ Partial Public Class frmMain
                     For i As UInteger = 0 To maxIndex
                         ' Bin index is Ceiling((value - IOMin) / width) - 1, floored at 0. With
                         ' IOMin 30 and width 10: 30 gives -1, clamped to 0; 40 gives 0; 41 gives
-                        ' 1.
-                        Dim indx As UInteger = Max(Ceiling((Values(i) - IOMin)/MaxWhithD4) - 1, 0)
-                        FilterArr(indx) += 1
+                        ' 1. Records skipped above are not counted.
+                        If EngineRun(Args.Terminal, ReportsRecords(i)) Then
+                            Dim indx As UInteger = Max(Ceiling((Values(i) - IOMin)/MaxWhithD4) - 1, 0)
+                            FilterArr(indx) += 1
+                        End If
                     Next
                     Dim ElemName As String = GetIOElemName(Args.Terminal.IOStilC(jj), Args.Terminal)
                     FormChart.Chart.ChartAreas.Add(ElemName)
@@ -270,13 +281,13 @@ Partial Public Class frmMain
                     FormChart.Chart.Titles(jj).TextStyle = DataVisualization.Charting.TextStyle.Shadow
                     FormChart.Chart.Legends.Clear()
                     For j As UInteger = 0 To MaxWhithBin - 1
-                        ' Axis text for bin j is IOMin + width*j to IOMin + width*(j+1) - 1. With
-                        ' IOMin 30 and width 10, bin 0 reads "30-39".
-                        Dim xv As String = (MaxWhithD4*j + IOMin).ToString & "-" &
-                                           (MaxWhithD4*(j + 1) - 1 + IOMin).ToString
+                        ' Axis text for bin j is IOMin + width*j + 1 (IOMin itself for bin 0) to
+                        ' IOMin + width*(j+1). With IOMin 30 and width 10, bin 0 reads "30-40".
+                        Dim xv As String = (MaxWhithD4*j + IOMin + If(j = 0, 0, 1)).ToString & "-" &
+                                           (MaxWhithD4*(j + 1) + IOMin).ToString
                         FormChart.Chart.Series(jj).Points.AddXY(j, FilterArr(j))
                         FormChart.Chart.Series(jj).Points(j).ToolTip = CStr(FilterArr(j))
-                        FormChart.Chart.Series(jj).Points(j).Label = (FilterArr(j)/maxIndex).ToString("P")
+                        FormChart.Chart.Series(jj).Points(j).Label = (FilterArr(j)/(maxIndex + 1)).ToString("P")
                         FormChart.Chart.Series(jj).Points(j).AxisLabel = xv
                     Next
                 End If
