@@ -11,7 +11,7 @@ Partial Public Class frmReports
 
         Try
 
-            Dim frm As New frmMutareCopiereCursa(Terminal.Name,
+            Using frm As New frmMutareCopiereCursa(Terminal.Name,
                                              Now.Date,
                                              DataOra1,
                                              DataOra2)
@@ -115,7 +115,7 @@ Partial Public Class frmReports
                     If TerminalToMC.Tip = TerminalsType.FM Then
                         '29:x -> 66:   173 -> 240:  ,77->199:
                         SQLCmd = "UPDATE " & TempTableName & " " &
-                                "SET io = REPLACE (io,'5:','1:') WHERE io LIKE '5:_;%';" & vbCrLf &
+                                "SET io = CONCAT('1:', SUBSTRING(io,3)) WHERE io LIKE '5:_;%';" & vbCrLf &
                                 "UPDATE " & TempTableName & " " &
                                 "Set io = REPLACE (io,';29:',';66:');" & vbCrLf &
                                 "UPDATE " & TempTableName & " " &
@@ -126,7 +126,7 @@ Partial Public Class frmReports
                     If TerminalToMC.Tip = TerminalsType.RT Then
                         '66->29; 240->173 , 199->77
                         SQLCmd = "UPDATE " & TempTableName & " " &
-                               "SET io = REPLACE (io,'1:','5:') WHERE io LIKE '1:_;%';" & vbCrLf &
+                               "SET io = CONCAT('5:', SUBSTRING(io,3)) WHERE io LIKE '1:_;%';" & vbCrLf &
                                "UPDATE " & TempTableName & " " &
                                "Set io = REPLACE (io,';66:',';29:');" & vbCrLf &
                                "UPDATE " & TempTableName & " " &
@@ -249,6 +249,7 @@ Partial Public Class frmReports
                  "Verificati Rapoartele", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Mutare/Copiere Cursa ")
             frmMain.SendError("tsmiMutaCursa_Click", ex)
