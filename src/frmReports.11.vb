@@ -260,9 +260,9 @@ Partial Public Class frmReports
                     sbSQLCommands.Append("UPDATE terminal_")
                     sbSQLCommands.Append(Terminal.Id)
                     sbSQLCommands.Append("_data SET `lat`=")
-                    sbSQLCommands.Append(lon.ToString(CultureInfo.InvariantCulture))
-                    sbSQLCommands.Append(", `lon`=")
                     sbSQLCommands.Append(lat.ToString(CultureInfo.InvariantCulture))
+                    sbSQLCommands.Append(", `lon`=")
+                    sbSQLCommands.Append(lon.ToString(CultureInfo.InvariantCulture))
                     sbSQLCommands.Append(" WHERE `date`='")
                     ' The row is matched on the UTC form of the grid time.
                     sbSQLCommands.Append(DTPrev.ToUniversalTime().ToString("yyyy-MM-dd HH:mm:ss"))
@@ -339,7 +339,7 @@ Partial Public Class frmReports
     ''' and 'S' opening and closing values from column 6.
     ''' </summary>
     Private Sub btnSaveData_Click(sender As Object, e As EventArgs) Handles btnSaveData.Click
-        Dim Rec As Byte, Final As Byte, SQLQuery As String, x As Double, i As Integer
+        Dim Rec As Byte, Final As Integer, SQLQuery As String, x As Double, i As Integer
         Try
             If TypeReport = ReportType.FAZ Then
                 ' The first data row sits lower when row 2 has a value in column 5: index 5
