@@ -18,11 +18,12 @@ Partial Public Class frmReports
                 ' window stays exactly one day: a From of day D becomes D+1 and To becomes D+2.
                 frmMain.dtpRDateFrom.Value = frmMain.dtpRDateFrom.Value.Date.AddDays(1)
                 frmMain.dtpRDateTo.Value = frmMain.dtpRDateFrom.Value.Date.AddDays(1)
-                ' Any failure while rebuilding the next day's report is swallowed so that the form
-                ' still closes.
+                ' Any failure while rebuilding the next day's report is logged and caught so that
+                ' the form still closes.
                 frmMain.btnRMakeReport_Click(Nothing, Nothing)
             End If
         Catch ex As Exception
+            frmMain.SendError("frmReports.btnClose_Click", ex)
         End Try
 
         Me.Close()
