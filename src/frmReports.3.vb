@@ -466,8 +466,15 @@ Partial Public Class frmReports
                 Dim MegeSuccess As Boolean = MergeFiles(Filename, TmpFiles)
                 Thread.Sleep(250)
                 ' By now MergeFiles has deleted Filename, so after a failed merge the previous
-                ' content is only in TmpFiles(0).
-                If Not MegeSuccess Then Throw New Exception("Eroare")
+                ' content is moved back from TmpFiles(0).
+                If Not MegeSuccess Then
+                    If IO.File.Exists(Filename) Then IO.File.Delete(Filename)
+                    File.Move(TmpFiles(0), Filename)
+                    If IO.File.Exists(TmpFiles(1)) Then IO.File.Delete(TmpFiles(1))
+                    Throw New Exception("Eroare")
+                End If
+                If IO.File.Exists(TmpFiles(0)) Then IO.File.Delete(TmpFiles(0))
+                If IO.File.Exists(TmpFiles(1)) Then IO.File.Delete(TmpFiles(1))
 
             End If
             If MessageBox.Show("Raportul a fost exportat cu succes in fisierul: " & vbCrLf & Filename & "." & vbCrLf & "Doriti sa-l vizualizati?", "Export Raport", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
@@ -527,7 +534,7 @@ Partial Public Class frmReports
             reader = New PdfReader(arrSsourceFiles(intSourceFile))
             Dim intNumberOfPages As Integer = reader.NumberOfPages
 
-            ' Every output page is A4 portrait, whatever size the source pages have.
+            ' Each output page takes the size and orientation of its source page.
             sourceDocument = New Document(PageSize.A4)
             PDFWriter = PdfWriter.GetInstance(sourceDocument, New FileStream(destinationFile, FileMode.Create))
             sourceDocument.Open()
@@ -537,15 +544,22 @@ Partial Public Class frmReports
                 ' PdfReader page numbers start at 1, so the counter is raised before each import.
                 Do While (intpageNumber < intNumberOfPages)
                     intpageNumber = (intpageNumber + 1)
+                    sourceDocument.SetPageSize(reader.GetPageSizeWithRotation(intpageNumber))
                     sourceDocument.NewPage()
                     pdfPage = PDFWriter.GetImportedPage(reader, intpageNumber)
-                    ' The identity matrix draws each imported page at its own size, anchored at
-                    ' the lower-left corner of the new page.
-                    directContent.AddTemplate(pdfPage, 1, 0, 0, 1, 0, 0)
+                    ' Rotated pages are drawn turned to fit the new page. Other pages are drawn
+                    ' at their own size, anchored at the lower-left corner of the new page.
+                    If reader.GetPageRotation(intpageNumber) = 90 Or reader.GetPageRotation(intpageNumber) = 270 Then
+                        directContent.AddTemplate(pdfPage, 0, -1, 1, 0, 0, reader.GetPageSizeWithRotation(intpageNumber).Height)
+                    Else
+                        directContent.AddTemplate(pdfPage, 1, 0, 0, 1, 0, 0)
+                    End If
                 Loop
 
                 intSourceFile = (intSourceFile + 1)
                 If intSourceFile < arrSsourceFiles.Length Then
+                    reader.Close()
+                    reader = Nothing
                     reader = New PdfReader(arrSsourceFiles(intSourceFile))
                     intNumberOfPages = reader.NumberOfPages
                 End If
@@ -555,9 +569,9 @@ Partial Public Class frmReports
             ' decides what to report.
             Success = False
         Finally
-            sourceDocument.Close()
-            reader.Close()
-            PDFWriter.Close()
+            If sourceDocument IsNot Nothing Then sourceDocument.Close()
+            If reader IsNot Nothing Then reader.Close()
+            If PDFWriter IsNot Nothing Then PDFWriter.Close()
         End Try
         Return Success
     End Function
