@@ -453,7 +453,7 @@ Partial Public Class frmReports
             Select Case CellEditCol
                 Case 0
                     Dim NewDate As DateTime
-                    ResBool = DateTime.TryParse(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, NewDate)
+                    ResBool = DateTime.TryParse(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, CultureInfo.CreateSpecificCulture("ro-RO"), DateTimeStyles.None, NewDate)
                     If ResBool Then
                         sbSQLCommands.Append("UPDATE terminal_")
                         sbSQLCommands.Append(Terminal.Id)
@@ -467,8 +467,8 @@ Partial Public Class frmReports
                         dgvRep.Rows(CellEditRow).Cells(0).Value = CellContVal
                     End If
                 Case 1
-                    Dim NewLat As Single
-                    ResBool = Single.TryParse(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, NewLat)
+                    Dim NewLat As Double
+                    ResBool = Double.TryParse(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, NewLat)
                     If ResBool Then
                         sbSQLCommands.Append("UPDATE terminal_")
                         sbSQLCommands.Append(Terminal.Id)
@@ -484,8 +484,8 @@ Partial Public Class frmReports
                         dgvRep.Rows(CellEditRow).Cells(1).Value = CellContVal
                     End If
                 Case 2
-                    Dim NewLon As Single
-                    ResBool = Single.TryParse(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, NewLon)
+                    Dim NewLon As Double
+                    ResBool = Double.TryParse(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, NewLon)
                     If ResBool Then
                         sbSQLCommands.Append("UPDATE terminal_")
                         sbSQLCommands.Append(Terminal.Id)
