@@ -20,7 +20,7 @@ Partial Public Class frmReports
                                 e.Value = Double.Parse(ReplaceDecSep(e.Value.ToString)).ToString("F2")
                             Case 3 'Odometru
                                 If e.Value = Nothing Then e.Value = Nothing
-                                e.Value = Double.Parse(ReplaceDecSep(e.Value.ToString)).ToString("F0")
+                                If e.Value IsNot Nothing Then e.Value = Double.Parse(ReplaceDecSep(e.Value.ToString)).ToString("F0")
                             Case 4 'Alimentari
                                 If e.Value IsNot Nothing AndAlso e.Value <> Nothing Then
                                     e.Value = Double.Parse(ReplaceDecSep(e.Value.ToString)).ToString("F2")
@@ -372,8 +372,10 @@ Partial Public Class frmReports
         Catch ex As Exception
             ' Any failure puts back the value saved in CellContVal for the edited cell and runs
             ' the whole recalculation again on the restored grid.
-            dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value = CellContVal
-            RecalcFAZ()
+            If Not Object.Equals(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, CellContVal) Then
+                dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value = CellContVal
+                RecalcFAZ()
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -397,8 +399,10 @@ Partial Public Class frmReports
             dgvRep.Rows(EndRow + 2).Cells(4).Value = ValDesc.ToString("F2")
 
         Catch ex As Exception
-            dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value = CellContVal
-            RecalcRepAlim()
+            If Not Object.Equals(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, CellContVal) Then
+                dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value = CellContVal
+                RecalcRepAlim()
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -457,8 +461,10 @@ Partial Public Class frmReports
             If calcStat Then dgvRep.Rows(EndRow + 1).Cells(8).Value = CostTotal.ToString("F2")
 
         Catch ex As Exception
-            dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value = CellContVal
-            RecalcTF()
+            If Not Object.Equals(dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value, CellContVal) Then
+                dgvRep.Rows(CellEditRow).Cells(CellEditCol).Value = CellContVal
+                RecalcTF()
+            End If
         End Try
     End Sub
     ''' <summary>
