@@ -136,6 +136,12 @@ Partial Public Class frmReports
                 Dim StartDate As Date = ActualDate + Pdp1
                 ' With equal times the strict > and < window would match nothing, so the departure
                 ' is moved one minute later.
+                If TypeReport = ReportType.FoaieDeParcursTip2 Then
+                    ' Tip2 rows carry their own dates: the arrival in Date2, the next departure in Date1.
+                    Dim D As Date
+                    If TryParseDT(dgvRep.Rows(SelRow).Cells("Date2").Value, D) Then EndDate = D + Pdv1
+                    If TryParseDT(dgvRep.Rows(SelRow + 1).Cells("Date1").Value, D) Then StartDate = D + Pdp1
+                End If
                 If EndDate = StartDate Then StartDate = StartDate.AddMinutes(1)
                 '//Stergem raportul (Speed 0 si trecem de la Date1 la Date 2)
                 If Terminal.Tip = TerminalsType.RT Then
@@ -165,6 +171,7 @@ Partial Public Class frmReports
                 Else
                     '//Executam SQL in mod silentios
                     SQL.btnExecuta_Click(Nothing, Nothing)
+                    SQL.Dispose()
                     SQL = Nothing
                     MessageBox.Show("Cursa a fost combinata in baza de date" & Environment.NewLine & "Verificati corectitudinea rapoartelor", "Combinare Curse", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
@@ -194,7 +201,7 @@ Partial Public Class frmReports
             End If
             '//Recalculam viteza medie
             Dim AvgSpeed As Double = TotalDist / TotalTime.TotalHours
-            If TypeReport = ReportType.FoaieDeParcursTip1 Or ReportType.FoaieDeParcursTip2 And frmMain.RDAvgSpeed = True Then
+            If dgvRep.Columns.Contains("AvgSpeed") Then
                 dgvRep.Rows(SelRow).Cells("AvgSpeed").Value = AvgSpeed.ToString("F2") & " km/h"
             End If
             '//Procesam ce sta si blocul urmator
@@ -220,7 +227,7 @@ Partial Public Class frmReports
                     dgvRep.Rows(FoundIndx).Cells("Stand").Value = frmMain.TSShort(StandF)
                 End If
                 Dim AvgSpeedRND As Double = Double.Parse(dgvRep.Rows(FoundIndx).Cells("Distance").Value.ToString.Replace(" km", "")) / DurataF.TotalHours
-                If TypeReport = ReportType.FoaieDeParcursTip1 Or ReportType.FoaieDeParcursTip2 And frmMain.RDAvgSpeed = True Then
+                If dgvRep.Columns.Contains("AvgSpeed") Then
                     dgvRep.Rows(FoundIndx).Cells("AvgSpeed").Value = AvgSpeedRND.ToString("F2") & " km/h"
                 End If
             End If
@@ -251,7 +258,7 @@ Partial Public Class frmReports
             End If
             '//Recalculam viteza medie
             Dim AvgSpeedF As Double = Double.Parse(dgvRep.Rows(FoundIndxF).Cells("Distance").Value.ToString.Replace(" km", "")) / DurataFf.TotalHours
-            If TypeReport = ReportType.FoaieDeParcursTip1 Or ReportType.FoaieDeParcursTip2 And frmMain.RDAvgSpeed = True Then
+            If dgvRep.Columns.Contains("AvgSpeed") Then
                 dgvRep.Rows(FoundIndxF).Cells("AvgSpeed").Value = AvgSpeedF.ToString("F2") & " km/h"
             End If
 
