@@ -64,6 +64,9 @@ Partial Public Class frmReports
                             e.Cancel = True
                             Exit Sub
                         End If
+                    Else
+                        e.Cancel = True
+                        Exit Sub
                     End If
                     DataOra2 = DataOra1
                     If frmMain.cmbRReportType.Items.Contains(ReportType.DateBrute.ToString) Then
@@ -157,6 +160,9 @@ Partial Public Class frmReports
                             e.Cancel = True
                             Exit Sub
                         End If
+                    Else
+                        e.Cancel = True
+                        Exit Sub
                     End If
 
                     If dgvRep.Rows(row).Cells(3).Value IsNot Nothing Then
@@ -216,6 +222,9 @@ Partial Public Class frmReports
                             e.Cancel = True
                             Exit Sub
                         End If
+                    Else
+                        e.Cancel = True
+                        Exit Sub
                     End If
                     ' Only whole-day actions are offered here, so both bounds are the row's
                     ' moment.
@@ -239,6 +248,9 @@ Partial Public Class frmReports
                             e.Cancel = True
                             Exit Sub
                         End If
+                    Else
+                        e.Cancel = True
+                        Exit Sub
                     End If
                     DataOra2 = DataOra1
                     If frmMain.ACT Or frmMain.tmpACT Then
@@ -259,6 +271,9 @@ Partial Public Class frmReports
                             e.Cancel = True
                             Exit Sub
                         End If
+                    Else
+                        e.Cancel = True
+                        Exit Sub
                     End If
                     DataOra2 = DataOra1
                     If dgvRep.Rows(row).Cells(1).Value IsNot Nothing Then
