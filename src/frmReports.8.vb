@@ -30,7 +30,7 @@ Partial Public Class frmReports
         Try
             If Not frmMain.pnlRoute.Enabled Then Exit Sub
 
-            If Not frmMain.cmbTTerminals.Items.Contains(Terminal.Name) Then frmMain.cmbTShowGroup.SelectedIndex = 0 : frmMain.cmbRShowGroup_SelectedIndexChanged(Nothing, Nothing)
+            If Not frmMain.cmbTTerminals.Items.Contains(Terminal.Name) Then frmMain.cmbTShowGroup.SelectedIndex = 0 : frmMain.cmbTShowGroup_SelectedIndexChanged(Nothing, Nothing)
 
             ' This covers the whole calendar day of DataOra1, from midnight to the next midnight.
             frmMain.dtpTDateFrom.Value = DataOra1.Date
@@ -264,14 +264,14 @@ Partial Public Class frmReports
             ' No is the default button, so pressing Enter does not delete.
             If MessageBox.Show("Doriti stergerea datelor zilei de " & DataOra1.Date.ToString("dd-MM-yyyy") & " pt. " & Terminal.Name, "Stergere Zi - " & Terminal.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
-                Dim LocalOffSet As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(DataOra1) ' ce decalaj are fata de UTC
-                Dim LocalOffSetADay As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(DataOra1.AddDays(1)) ' pentru a lua in considerare si o eventuala schimbare de ora.
+                Dim LocalOffSet As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(DataOra1.Date) ' ce decalaj are fata de UTC
+                Dim LocalOffSetADay As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(DataOra1.Date.AddDays(1)) ' pentru a lua in considerare si o eventuala schimbare de ora.
                 ' The day is taken in local time, but `date` is stored in UTC, so each bound is
                 ' shifted back by the UTC offset in force at that moment. The offset is read
                 ' separately at the day's start and at the next midnight, so a clock change inside
                 ' the day still gives the right end bound. For example, with an offset of +2 h,
                 ' local midnight becomes 22:00 UTC of the previous day.
-                Dim strSQL As String = "DELETE FROM terminal_" & Terminal.Id & "_data WHERE `date` >= '" & DataOra1.Date.ToString("yyyy-MM-dd HH:mm:ss") & "' - INTERVAL " & LocalOffSet.Hours.ToString("D") & " HOUR AND `date` <= '" & DataOra1.Date.AddDays(1).ToString("yyyy-MM-dd HH:mm:ss") & "' - INTERVAL " & LocalOffSetADay.Hours.ToString("D") & " HOUR;" 'cu ora UTC.
+                Dim strSQL As String = "DELETE FROM terminal_" & Terminal.Id & "_data WHERE `date` >= '" & DataOra1.Date.ToString("yyyy-MM-dd HH:mm:ss") & "' - INTERVAL " & CInt(LocalOffSet.TotalMinutes).ToString("D") & " MINUTE AND `date` <= '" & DataOra1.Date.AddDays(1).ToString("yyyy-MM-dd HH:mm:ss") & "' - INTERVAL " & CInt(LocalOffSetADay.TotalMinutes).ToString("D") & " MINUTE;" 'cu ora UTC.
 
                 Dim frmCMDsql As New frmSQLCommnads
 
@@ -363,7 +363,7 @@ Partial Public Class frmReports
 
                         Case 4
 
-                            sbSQLCommands.Append("`speed`=" & CInt(Media2))
+                            sbSQLCommands.Append("`speed`=" & dgvRep.Rows(row).Cells(col).Value.ToString)
 
                         Case Is > 4
 
