@@ -228,9 +228,10 @@ Partial Public Class frmReports
                     dgvRep.Rows(RowIndex).Cells(TensiuneBaterie).Value = 28000
                 End If
                 If IntrareAnalogica1 Then
-                    If dgvRep.Rows(RowIndex).Cells(IntrareAnalogica1).Value IsNot Nothing Then UpdateCommand = ";9:" & dgvRep.Rows(RowIndex).Cells(IntrareAnalogica1).Value
+                    If dgvRep.Rows(RowIndex).Cells(IntrareAnalogica1).Value IsNot Nothing Then UpdateCommand = ";" & IIf(Terminal.Tip = TerminalsType.FM, "9", "22") & ":" & dgvRep.Rows(RowIndex).Cells(IntrareAnalogica1).Value
                 End If
-                If Terminal.Tip = TerminalsType.FM Then UpdateCommandComplet = "1:0" & UpdateCommand & ";66:13000;199:" & dgvRep.Rows(RowIndex).Cells(OdometruVirtual).Value & ";240:1;258:" & dgvRep.Rows(RowIndex).Cells(Directie).Value & ";259:" & dgvRep.Rows(RowIndex).Cells(Sateliti).Value Else UpdateCommandComplet = "5:0" & UpdateCommand & ";29:13000;77:" & dgvRep.Rows(RowIndex).Cells(OdometruVirtual).Value & ";173:1;258:" & dgvRep.Rows(RowIndex).Cells(Directie).Value & ";259:" & dgvRep.Rows(RowIndex).Cells(Sateliti).Value
+                Dim Oprit As Boolean = sender.ToString = "Fortare Motor Oprit"
+                If Terminal.Tip = TerminalsType.FM Then UpdateCommandComplet = IIf(Oprit, "1:0", "1:1") & UpdateCommand & IIf(Oprit, ";66:13000;199:0;240:0", ";66:28000;199:" & dgvRep.Rows(RowIndex).Cells(OdometruVirtual).Value & ";240:1") & ";258:" & dgvRep.Rows(RowIndex).Cells(Directie).Value & ";259:" & dgvRep.Rows(RowIndex).Cells(Sateliti).Value Else UpdateCommandComplet = IIf(Oprit, "5:0", "5:1") & UpdateCommand & IIf(Oprit, ";29:13000;77:0;173:0", ";29:28000;77:" & dgvRep.Rows(RowIndex).Cells(OdometruVirtual).Value & ";173:1") & ";258:" & dgvRep.Rows(RowIndex).Cells(Directie).Value & ";259:" & dgvRep.Rows(RowIndex).Cells(Sateliti).Value
 
                 ' Statements are emitted once per selected cell. Two selected cells in one row
                 ' produce two identical UPDATEs for that row.
