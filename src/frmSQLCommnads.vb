@@ -56,9 +56,11 @@ Public Class frmSQLCommnads
                 e.Handled = True
 
             Case 3 'Copy
+                If String.IsNullOrEmpty(txtSQLCmd.SelectedText) Then Exit Select
                 Clipboard.Clear()
                 Clipboard.SetText(txtSQLCmd.SelectedText, TextDataFormat.Text)
             Case 24 'cut
+                If String.IsNullOrEmpty(txtSQLCmd.SelectedText) Then Exit Select
                 Clipboard.Clear()
                 Clipboard.SetText(txtSQLCmd.SelectedText, TextDataFormat.Text)
                 txtSQLCmd.SelectedText = String.Empty
