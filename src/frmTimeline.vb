@@ -17,12 +17,14 @@ Public Class frmTimeline
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
-            ' A cancelled dialog returns False and shows nothing; only IOException is caught here.
-            If SaveGraph(GetBitmap) Then
-                MessageBox.Show("Graficul a fost salvat cu succes.", "Salvare Grafic", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            End If
+            ' A cancelled dialog returns False and shows nothing; file and GDI+ save errors are caught here.
+            Using bmp As Bitmap = GetBitmap()
+                If SaveGraph(bmp) Then
+                    MessageBox.Show("Graficul a fost salvat cu succes.", "Salvare Grafic", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End If
+            End Using
 
-        Catch ex As System.IO.IOException
+        Catch ex As Exception When TypeOf ex Is System.IO.IOException OrElse TypeOf ex Is UnauthorizedAccessException OrElse TypeOf ex Is System.Runtime.InteropServices.ExternalException
             MessageBox.Show("Eroare la salvarea graficului. Va rog reincercati." & Chr(13) + Chr(10) & "Daca problema persista va rog contactati administratorul.", "Eroare Salvare Grafic", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -42,20 +44,22 @@ Public Class frmTimeline
         If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' get the image format like jpg, gif, png.
             Dim format As ImageFormat = ImageFormat.Bmp
-            ' Matching is case-sensitive: only a lowercase ending picks a format, and every other
+            ' Matching ignores case: a known ending in any case picks a format, and every other
             ' name keeps the BMP default.
-            If SaveFileDialog1.FileName.EndsWith("jpg") Then
+            If SaveFileDialog1.FileName.EndsWith("jpg", System.StringComparison.OrdinalIgnoreCase) Then
                 format = ImageFormat.Jpeg
-            ElseIf SaveFileDialog1.FileName.EndsWith("gif") Then
+            ElseIf SaveFileDialog1.FileName.EndsWith("gif", System.StringComparison.OrdinalIgnoreCase) Then
                 format = ImageFormat.Gif
-            ElseIf SaveFileDialog1.FileName.EndsWith("png") Then
+            ElseIf SaveFileDialog1.FileName.EndsWith("png", System.StringComparison.OrdinalIgnoreCase) Then
                 format = ImageFormat.Png
-            ElseIf SaveFileDialog1.FileName.EndsWith("tif") Then
+            ElseIf SaveFileDialog1.FileName.EndsWith("tif", System.StringComparison.OrdinalIgnoreCase) Then
                 format = ImageFormat.Tiff
             End If
 
             ' save the screenshot.
-            cBitmap.Save(SaveFileDialog1.FileName, format)
+            Using fs As New System.IO.FileStream(SaveFileDialog1.FileName, System.IO.FileMode.Create)
+                cBitmap.Save(fs, format)
+            End Using
             Return True
         Else
             Return False
