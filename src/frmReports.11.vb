@@ -315,11 +315,12 @@ Partial Public Class frmReports
 
                 sbSQLCommands.Append("UPDATE terminal_")
                 sbSQLCommands.Append(Terminal.Id)
-                ' Rewrites the counter inside the io text by replacing ":old;" with ":new;". This
-                ' only changes a reading stored in exactly that delimited form.
-                sbSQLCommands.Append("_data SET io= REPLACE (io,':")
+                ' Rewrites the counter inside the io text by replacing ";id:old;" with ";id:new;",
+                ' the column's name being the io id. This only changes a reading stored in exactly
+                ' that delimited form.
+                sbSQLCommands.Append("_data SET io= REPLACE (io,';" & dgvRep.Columns(ColIndex).Name & ":")
                 sbSQLCommands.Append(CounterView)
-                sbSQLCommands.Append(";',':")
+                sbSQLCommands.Append(";',';" & dgvRep.Columns(ColIndex).Name & ":")
                 sbSQLCommands.Append(Counter)
                 sbSQLCommands.Append(";') WHERE `date`='")
                 sbSQLCommands.Append(DT.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss"))
