@@ -46,9 +46,8 @@ Partial Public Class frmMain
         TermTimp = GetWorkTimeDetailV2023(Args.Terminal, 0)
         ' NrZile counts the calendar days the period touches, including a partial last day. From
         ' 10.03 08:00 to 12.03 00:00 gives 2 days (10th and 11th); to 12.03 06:00 gives 3. If
-        ' DataFrom is not before DataTo it stays 0 and neither day loop runs. Being a Byte, it
-        ' overflows past 255 days.
-        Dim NrZile As Byte = 0
+        ' DataFrom is not before DataTo it stays 0 and neither day loop runs.
+        Dim NrZile As Integer = 0
         Dim StartDate As Date = Args.DataFrom
         Do While StartDate < Args.DataTo
             StartDate = StartDate.AddDays(1).Date
@@ -124,7 +123,7 @@ Partial Public Class frmMain
             ' Freezing this header row also freezes the rows above it, so the headers stay in view
             ' while scrolling.
             Rep.dgvRep.Rows(IndexRow).Frozen = True
-            For i As Byte = 1 To NrZile
+            For i As Integer = 1 To NrZile
                 tsUsed = New TimeSpan(0)
                 ' Assigning Nothing to a Decimal resets it to 0 for the new day.
                 decWorkTodayFromFile = Nothing
@@ -239,7 +238,7 @@ Partial Public Class frmMain
             ' Flag records the layout: 1 for weekly, 0 for the daily layout.
             Rep.Flag = 1
         Else 'grupat pe zi
-            For i As Byte = 1 To NrZile
+            For i As Integer = 1 To NrZile
                 ' The header block appears once before the first day, or before every day when
                 ' Print1Day1Page is set. Only the first copy uses the spaced "Prestator :" label.
                 If HeaderDN And (i = 1 Or (HeaderDN And Print1Day1Page)) Then
