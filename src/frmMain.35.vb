@@ -33,7 +33,7 @@ Partial Public Class frmMain
         Dim Terminare As Boolean
         Dim F As Int32
         Dim fel As String
-        Dim nrvaln As Byte
+        Dim nrvaln As Integer
         Dim InterVals As Int32
         Dim InterSum As Int32
         Dim m As UInt32
@@ -54,7 +54,7 @@ Partial Public Class frmMain
                 If String.IsNullOrEmpty(fel) Then Return Nothing
 
                 For FS = 0 To Records.Length - 1
-                    nrvaln = Records(FS).IoElem.Length
+                    nrvaln = If(Records(FS).IoElem Is Nothing, 0, Records(FS).IoElem.Length)
                     ' Grows IoElem by one; the new element sits at index nrvaln.
                     ReDim Preserve Records(FS).IoElem(nrvaln)
                     Records(FS).IoElem(nrvaln).Id = FLMax
