@@ -250,9 +250,8 @@ Partial Public Class frmMain
 
                         frmToAdd.dgvRep.Rows(Key).Cells("DurDep").Value = TSShort(TS)
                         ' Average speed over the leg, e.g. 12.35 km in 20 minutes is 37.05 km/h.
-                        ' Equal timestamps make TotalHours 0, and the Double division gives
-                        ' Infinity or NaN instead of throwing.
-                        Dim Calc As Double = Dif / TS.TotalHours
+                        ' Equal timestamps make TotalHours 0, and the speed is then shown as 0.
+                        Dim Calc As Double = IIf(TS.TotalHours = 0, 0, Dif / TS.TotalHours)
                         frmToAdd.dgvRep.Rows(Key).Cells("AvgSpeed").Value = Calc.ToString("F2") + " km/h"
                     End If
 
