@@ -294,11 +294,10 @@ Partial Public Class frmMain
                     frmRaport.dgvRep.Rows(nx).Cells("TFunc").Value = TSShort(DT(x).TimpFunctionare)
                     TimpFunc += DT(x).TimpFunctionare
                     frmRaport.dgvRep.Rows(nx).Cells("Consum").Value = DT(x).Consum.ToString("F2")
-                    If DT(x).Consum > 0 Then
+                    If DT(x).Consum > 0 AndAlso DT(x).TimpFunctionare.TotalHours > 0 Then
                         ' Litres per hour is consumption over running hours, so 3.5 L over 1 h 30
-                        ' min gives 3.5 / 1.5 = 2.33. The Consum > 0 test skips the division when
-                        ' nothing was used. A positive amount over zero running time still divides
-                        ' by zero and yields infinity, not an exception.
+                        ' min gives 3.5 / 1.5 = 2.33. The test skips the division when nothing was
+                        ' used or the engine did not run.
                         frmRaport.dgvRep.Rows(nx).Cells("ConsumOra").Value = (DT(x).Consum / DT(x).TimpFunctionare.TotalHours).ToString("F2")
                     Else
                         frmRaport.dgvRep.Rows(nx).Cells("ConsumOra").Value = ConsumOra.ToString("F2")
@@ -337,7 +336,7 @@ Partial Public Class frmMain
                             frmRaport.dgvRep.Rows(nx).Cells("TFunc").Value = TSShort(DT(x).TimpFunctionare)
                             TimpFunc += DT(x).TimpFunctionare
                             frmRaport.dgvRep.Rows(nx).Cells("Consum").Value = DT(x).Consum.ToString("F2")
-                            If DT(x).Consum > 0 Then
+                            If DT(x).Consum > 0 AndAlso DT(x).TimpFunctionare.TotalHours > 0 Then
                                 frmRaport.dgvRep.Rows(nx).Cells("ConsumOra").Value = (DT(x).Consum / DT(x).TimpFunctionare.TotalHours).ToString("F2")
                             Else
                                 frmRaport.dgvRep.Rows(nx).Cells("ConsumOra").Value = ConsumOra.ToString("F2")
@@ -356,7 +355,7 @@ Partial Public Class frmMain
             frmRaport.dgvRep.Rows(x).DefaultCellStyle.Font = BigFont
             frmRaport.dgvRep.Rows.Item(x).Cells.Item("TFunc").Value = TSShort(TimpFunc)
             frmRaport.dgvRep.Rows.Item(x).Cells.Item("Consum").Value = ConsumTotal.ToString("F2")
-            If ConsumTotal > 0 Then
+            If ConsumTotal > 0 AndAlso TimpFunc.TotalHours > 0 Then
                 ' The total rate divides summed litres by summed hours, so it is weighted by
                 ' running time. For example, 12 L over 8 h gives 1.50, whatever the per-row rates
                 ' were.
