@@ -501,7 +501,7 @@ Partial Public Class frmMain
                                     TripDist += Records(lidx).GetIOValue(DistanceId)
 
                                     lidx += 1UI
-                                Loop While TripDist <= MinTripDist AndAlso lidx < LastIndex AndAlso Records(lidx).DateTime - Records(idx).DateTime < MinStand
+                                Loop While TripDist <= MinTripDist AndAlso lidx <= LastIndex AndAlso Records(lidx).DateTime - Records(idx).DateTime < MinStand
 
                                 ' The open stop is written before the record that starts the trip,
                                 ' so every stop entry is followed by its departure point.
@@ -669,8 +669,7 @@ Partial Public Class frmMain
                             If TempRes.StandTime <> New TimeSpan Then
                                 Dim TripDist As UInteger = 0UI
                                 Dim lidx As UInteger = CUInt(idx)
-                                ' This look-ahead may include the last record, while the one in
-                                ' DataToTripRouteFM stops before it.
+                                ' This look-ahead may include the last record.
                                 Do
                                     TripDist += Records(lidx).GetIOValue(DistanceId)
                                     lidx += 1UI
