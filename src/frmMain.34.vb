@@ -223,7 +223,7 @@ Partial Public Class frmMain
                                 Do
                                     ActualIOCount += Records(j).GetIOValue(Parameter)
                                     j += 1
-                                Loop Until ActualIOCount > MinDistance OrElse (j >= Records.Length - 1 OrElse Records(j).DateTime - Records(i).DateTime >= MinTime)
+                                Loop Until ActualIOCount > MinDistance OrElse (j > Records.Length - 1 OrElse Records(j).DateTime - Records(i).DateTime >= MinTime)
                                 If ActualIOCount > MinDistance Then
                                     ReDim Preserve StandPoints(NewPointsIndex)
                                     FirstPoint.StandTime = ResetSec(Records(i).DateTime) - FirstPoint.AVL.DateTime
