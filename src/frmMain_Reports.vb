@@ -166,8 +166,8 @@ Partial Public Class frmMain
                         MaxVal = Max(MaxVal, Val)
                     Next
                     ' Round the range outward to tens. E.g. min 23 and max 187 become 20 and 190,
-                    ' giving diffM 170.
-                    MinVal = Truncate(MinVal / 10) * 10
+                    ' giving diffM 170; min -37 becomes -40.
+                    MinVal = Floor(MinVal / 10) * 10
                     MaxVal = Math.Ceiling(MaxVal / 10) * 10
                     Dim diffM As Integer = MaxVal - MinVal
 
