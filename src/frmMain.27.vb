@@ -235,12 +235,11 @@ Partial Public Class frmMain
                     Next
                     ' After a full pass nrGr holds the count for the last candidate, 1 unless the
                     ' range exceeds 100000, so the remembered best is used instead. If every
-                    ' speed is equal the range is 0 and no candidate yields a group. Then
-                    ' nrGr - 1 underflows the unsigned type and throws, the Catch reports it, and
-                    ' Nothing is returned.
+                    ' speed is equal the range is 0 and no candidate yields a group, so there is
+                    ' one group of width 10.
                     If nrGr <= bestNrGr Then
-                        nrGr = bestNrGr
-                        grInterval = bestIndex
+                        nrGr = Max(bestNrGr, 1)
+                        grInterval = Max(bestIndex, rangeGroups(0))
                     End If
 
                     ReDim groupData(nrGr - 1)
