@@ -258,10 +258,11 @@ Partial Public Class frmMain
                 ' only with the left one.
                 cmbTHTerminals.SelectedItem = tmpTerm.Name
             ElseIf Object.Equals(item.Overlay, PinPosOverlay) Then
-                Dim ti As New frmInputBox("Introduceti denumirea pozitiei", "Denumire pozitie", item.ToolTipText)
-                If ti.ShowDialog(Me) = DialogResult.OK Then
-                    item.ToolTipText = ti.txtInputText.Text
-                End If
+                Using ti As New frmInputBox("Introduceti denumirea pozitiei", "Denumire pozitie", item.ToolTipText)
+                    If ti.ShowDialog(Me) = DialogResult.OK Then
+                        item.ToolTipText = ti.txtInputText.Text
+                    End If
+                End Using
             End If
         Catch ex As Exception
             SendError("MainMap_OnMarkerClick", ex)

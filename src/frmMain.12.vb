@@ -178,6 +178,7 @@ Partial Public Class frmMain
                 bolCTPuncte = True
                 UpdateStatusBar()
             End If
+            Frm.Dispose()
         Catch ex As Exception
             SendError("tsmiCTPuncteMachete_Click", ex)
         End Try
@@ -460,8 +461,9 @@ Partial Public Class frmMain
                 ' The last record was written one step before CTData.
                 sb = sbCreareTraseu.Replace("'aici'", "'" & CTData.AddMinutes(-TimeToAdd).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'")
             ElseIf bolCTCreareMacheta Then
-                Dim Titlu As New frmInputBox("Introduceti titlul machetei", "Macheta Traseu", Nothing)
-                If Puncte.Count > 1 AndAlso Titlu.ShowDialog(Me) = DialogResult.OK Then File.AppendAllLines(AD & "MacheteCT.ini", {"[" & Titlu.txtInputText.Text & "]"}.Concat(Puncte))
+                Using Titlu As New frmInputBox("Introduceti titlul machetei", "Macheta Traseu", Nothing)
+                    If Puncte.Count > 1 AndAlso Titlu.ShowDialog(Me) = DialogResult.OK Then File.AppendAllLines(AD & "MacheteCT.ini", {"[" & Titlu.txtInputText.Text & "]"}.Concat(Puncte))
+                End Using
             ElseIf bolCTPuncte AndAlso CalcDistRoute IsNot Nothing Then
                 File.WriteAllLines(AD & "TempCT.ini", Puncte)
                 CTTerm = MyTerminalsList.Item(If(pnlRoute.Expand, cmbTTerminals, If(pnlReports.Expand, cmbRTerminals, cmbTHTerminals)).SelectedItem.ToString())
@@ -497,14 +499,15 @@ Partial Public Class frmMain
             ElseIf bolCTTimpF AndAlso Not tmpStart.IsEmpty Then
                 ' frmCurse collects the working intervals: engine on at each start, off at each end.
                 CTTerm = MyTerminalsList.Item(If(pnlRoute.Expand, cmbTTerminals, If(pnlReports.Expand, cmbRTerminals, cmbTHTerminals)).SelectedItem.ToString())
-                Dim Curse As New frmCurse
-                If Curse.ShowDialog(Me) = DialogResult.OK Then
-                    sb.AppendLine("#Timp functionare " & CTTerm.Name)
-                    For i As Integer = 0 To Curse.tlpTabel.RowCount - 1
-                        sb.AppendLine(CTRow(CType(Curse.tlpTabel.GetControlFromPosition(1, i), DateTimePicker).Value, MapCalcOverlay.Markers(tempMarkerIndex).Position, 0, 0, 0, True))
-                        sb.AppendLine(CTRow(CType(Curse.tlpTabel.GetControlFromPosition(2, i), DateTimePicker).Value, MapCalcOverlay.Markers(tempMarkerIndex).Position, 0, 0, 0, False))
-                    Next
-                End If
+                Using Curse As New frmCurse
+                    If Curse.ShowDialog(Me) = DialogResult.OK Then
+                        sb.AppendLine("#Timp functionare " & CTTerm.Name)
+                        For i As Integer = 0 To Curse.tlpTabel.RowCount - 1
+                            sb.AppendLine(CTRow(CType(Curse.tlpTabel.GetControlFromPosition(1, i), DateTimePicker).Value, MapCalcOverlay.Markers(tempMarkerIndex).Position, 0, 0, 0, True))
+                            sb.AppendLine(CTRow(CType(Curse.tlpTabel.GetControlFromPosition(2, i), DateTimePicker).Value, MapCalcOverlay.Markers(tempMarkerIndex).Position, 0, 0, 0, False))
+                        Next
+                    End If
+                End Using
             End If
             If sb.Length > 0 Then
                 Dim frmSql As New frmSQLCommnads

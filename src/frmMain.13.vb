@@ -61,7 +61,9 @@ Partial Public Class frmMain
                 frmInputBox = New frmInputBox("Introduceti cuvintele cheie ale adresei." & vbCrLf & "Ex.: strada, oras, tara." & vbCrLf & "Inclusiv Firme sau Puncte de Interes.", "Cautare Adresa", strAdresa)
                 If frmInputBox.ShowDialog(Me) = DialogResult.OK Then
                     strAdresa = frmInputBox.txtInputText.Text
+                    frmInputBox.Dispose()
                 Else
+                    frmInputBox.Dispose()
                     Exit Sub
                 End If
             Loop While String.IsNullOrEmpty(strAdresa)
@@ -141,23 +143,24 @@ Partial Public Class frmMain
                     End If
                 End If
             End If
-            Dim Frm As New frmCoordonate(P)
-            If blFromLink Then
-                Frm.Text = "Coordonate din Link"
-                ' The light blue fields show that the values came from the link, not from the
-                ' click.
-                Frm.numLat.BackColor = Color.FromKnownColor(KnownColor.LightBlue)
-                Frm.numLon.BackColor = Color.FromKnownColor(KnownColor.LightBlue)
-            End If
-            If Frm.ShowDialog(Me) = DialogResult.OK Then
-                chkTHCenterMap.Checked = False
-                MainMap.Position = Frm.Punct
-                Dim m As GMarkerGoogle = New GMarkerGoogle(MainMap.Position, GMarkerGoogleType.red_pushpin) With {.ToolTipMode = MarkerTooltipMode.Always}
-                m.ToolTipText = "Latitudine: " & MainMap.Position.Lat.ToString("F7") & vbCrLf & "Longitudine: " & MainMap.Position.Lng.ToString("F7")
-                m.ToolTip.TextPadding = New Size(5, 5)
-                m.ToolTip.Font = New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Pixel)
-                PinPosOverlay.Markers.Add(m)
-            End If
+            Using Frm As New frmCoordonate(P)
+                If blFromLink Then
+                    Frm.Text = "Coordonate din Link"
+                    ' The light blue fields show that the values came from the link, not from the
+                    ' click.
+                    Frm.numLat.BackColor = Color.FromKnownColor(KnownColor.LightBlue)
+                    Frm.numLon.BackColor = Color.FromKnownColor(KnownColor.LightBlue)
+                End If
+                If Frm.ShowDialog(Me) = DialogResult.OK Then
+                    chkTHCenterMap.Checked = False
+                    MainMap.Position = Frm.Punct
+                    Dim m As GMarkerGoogle = New GMarkerGoogle(MainMap.Position, GMarkerGoogleType.red_pushpin) With {.ToolTipMode = MarkerTooltipMode.Always}
+                    m.ToolTipText = "Latitudine: " & MainMap.Position.Lat.ToString("F7") & vbCrLf & "Longitudine: " & MainMap.Position.Lng.ToString("F7")
+                    m.ToolTip.TextPadding = New Size(5, 5)
+                    m.ToolTip.Font = New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Pixel)
+                    PinPosOverlay.Markers.Add(m)
+                End If
+            End Using
         Catch ex As Exception
             SendError("tsmiCautareCoordonate_Click", ex)
         End Try
@@ -167,12 +170,13 @@ Partial Public Class frmMain
         Try
             Dim strLocatie As String = Nothing
             Dim P As PointLatLng = MainMap.FromLocalToLatLng(tmpRClickPoint.X, tmpRClickPoint.Y)
-            Dim frmInputBox As New frmInputBox("Introduceti denumirea pozitiei", "Denumire pozitie", Nothing)
-            If frmInputBox.ShowDialog(Me) = DialogResult.OK Then
-                strLocatie = frmInputBox.txtInputText.Text
-            Else
-                Exit Sub
-            End If
+            Using frmInputBox As New frmInputBox("Introduceti denumirea pozitiei", "Denumire pozitie", Nothing)
+                If frmInputBox.ShowDialog(Me) = DialogResult.OK Then
+                    strLocatie = frmInputBox.txtInputText.Text
+                Else
+                    Exit Sub
+                End If
+            End Using
             ' An empty name adds no pin and shows no message.
             If Not String.IsNullOrEmpty(strLocatie) Then
                 Dim m As GMarkerGoogle = New GMarkerGoogle(P, GMarkerGoogleType.red_pushpin) With {.ToolTipMode = MarkerTooltipMode.Always}
@@ -317,6 +321,7 @@ Partial Public Class frmMain
                 Dim strDrum As String = Frm.txtDrum.Text
                 Dim intNumKm As Integer = CInt(Frm.numKm.Value)
                 LastCatDrum = CStr(Frm.cmbCatDrum.SelectedItem)
+                Frm.Dispose()
                 If Not String.IsNullOrEmpty(strDrum) Then
                     ' The direction is the sign of the step. Entering 15 after 12 gives +1;
                     ' entering the same kilometre gives 0, so the next suggestion repeats it.
@@ -337,12 +342,13 @@ Partial Public Class frmMain
                         ElseIf Not String.IsNullOrEmpty(Placemark.Value.SubAdministrativeAreaName) Then
                             strLoc = Placemark.Value.SubAdministrativeAreaName
                         Else
-                            Dim Frm1 As New frmInputBox("Localitatea nu poate fi detectata" & vbCrLf & "Introduceti localitatea cea mai apropiata de pozitie ", "Denumirea Localitatii", LastLoc)
-                            If Frm1.ShowDialog(Me) = DialogResult.OK Then
-                                strLoc = Frm1.txtInputText.Text
-                            Else
-                                Exit Sub
-                            End If
+                            Using Frm1 As New frmInputBox("Localitatea nu poate fi detectata" & vbCrLf & "Introduceti localitatea cea mai apropiata de pozitie ", "Denumirea Localitatii", LastLoc)
+                                If Frm1.ShowDialog(Me) = DialogResult.OK Then
+                                    strLoc = Frm1.txtInputText.Text
+                                Else
+                                    Exit Sub
+                                End If
+                            End Using
                         End If
                         ' The stored value is sent in the message and becomes the next prompt's
                         ' default.
@@ -350,22 +356,23 @@ Partial Public Class frmMain
                         If Not String.IsNullOrEmpty(Placemark.Value.AdministrativeAreaName) Then
                             strPlacemarkCodJudet = GetCodJudet(frmReports.ReplaceChar(Placemark.Value.AdministrativeAreaName))
                         Else
-                            Dim Frm1 As New frmInputBox("Judetul nu poate fi detectat" & vbCrLf & "Introduceti denumirea judetului ", "Denumirea Judetului", LastJud)
-                            If Frm1.ShowDialog(Me) = DialogResult.OK Then
-                                ' More than three characters are treated as a county name and
-                                ' converted to a code. Exactly two characters, or "Buc", are used
-                                ' as typed. Anything else, including empty text, is rejected.
-                                If Frm1.txtInputText.Text.Length > 3 Then
-                                    strPlacemarkCodJudet = GetCodJudet(Frm1.txtInputText.Text)
-                                ElseIf Frm1.txtInputText.Text.Length = 2 Or Frm1.txtInputText.Text = "Buc" Then
-                                    strPlacemarkCodJudet = Frm1.txtInputText.Text
+                            Using Frm1 As New frmInputBox("Judetul nu poate fi detectat" & vbCrLf & "Introduceti denumirea judetului ", "Denumirea Judetului", LastJud)
+                                If Frm1.ShowDialog(Me) = DialogResult.OK Then
+                                    ' More than three characters are treated as a county name and
+                                    ' converted to a code. Exactly two characters, or "Buc", are used
+                                    ' as typed. Anything else, including empty text, is rejected.
+                                    If Frm1.txtInputText.Text.Length > 3 Then
+                                        strPlacemarkCodJudet = GetCodJudet(Frm1.txtInputText.Text)
+                                    ElseIf Frm1.txtInputText.Text.Length = 2 Or Frm1.txtInputText.Text = "Buc" Then
+                                        strPlacemarkCodJudet = Frm1.txtInputText.Text
+                                    Else
+                                        MessageBox.Show("Denumirea Judetului nu e corecta", "Denumire Judet", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                                        Exit Sub
+                                    End If
                                 Else
-                                    MessageBox.Show("Denumirea Judetului nu e corecta", "Denumire Judet", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                                     Exit Sub
                                 End If
-                            Else
-                                Exit Sub
-                            End If
+                            End Using
                         End If
                         LastJud = strPlacemarkCodJudet
                         ' Fields are separated by "|", with longitude before latitude, and the
@@ -374,6 +381,8 @@ Partial Public Class frmMain
                             strPlacemarkCodJudet & "|" & LastCatDrum & "|" & LastLoc & "`~")
                     End If
                 End If
+            Else
+                Frm.Dispose()
             End If
             ' This is reached after cancelling or after sending; the Exit Sub paths above skip it
             ' and leave the pin on the map.

@@ -405,26 +405,27 @@ Partial Public Class frmMain
             Do
                 showInputBox = True
 
-                Dim nameFrm As New frmPOIName
-                ' The two placeholder entries of the filter list are left out, so they can never
-                ' be chosen as a category.
-                For Each item In cmbAPCategorii.Items
-                    If item.ToString <> "<Toate>" And
-                    item.ToString <> "<Nedefinit>" Then
-                        nameFrm.cmbCategory.Items.Add(item)
-                    End If
+                Using nameFrm As New frmPOIName
+                    ' The two placeholder entries of the filter list are left out, so they can never
+                    ' be chosen as a category.
+                    For Each item In cmbAPCategorii.Items
+                        If item.ToString <> "<Toate>" And
+                        item.ToString <> "<Nedefinit>" Then
+                            nameFrm.cmbCategory.Items.Add(item)
+                        End If
 
-                Next
-                nameFrm.txtName.Text = OldName
-                nameFrm.cmbCategory.SelectedItem = OldCategory
-                If nameFrm.ShowDialog(Me) = DialogResult.OK Then
-                    tmpNewName = nameFrm.txtName.Text
-                    tmpNewCategory = nameFrm.cmbCategory.Text
-                Else
-                    ' Cancelling clears the circle selection only; RClickPOIPoly is kept.
-                    POICircularToEdit = Nothing
-                    Exit Sub
-                End If
+                    Next
+                    nameFrm.txtName.Text = OldName
+                    nameFrm.cmbCategory.SelectedItem = OldCategory
+                    If nameFrm.ShowDialog(Me) = DialogResult.OK Then
+                        tmpNewName = nameFrm.txtName.Text
+                        tmpNewCategory = nameFrm.cmbCategory.Text
+                    Else
+                        ' Cancelling clears the circle selection only; RClickPOIPoly is kept.
+                        POICircularToEdit = Nothing
+                        Exit Sub
+                    End If
+                End Using
 
 
                 If String.IsNullOrEmpty(tmpNewName) Then
@@ -561,30 +562,31 @@ Partial Public Class frmMain
                     Do
                         showInputBox = True
 
-                        Dim nameFrm As New frmPOIName
-                        For Each item In cmbAPCategorii.Items
-                            If item.ToString <> "<Toate>" And
-                                item.ToString <> "<Nedefinit>" Then
-                                nameFrm.cmbCategory.Items.Add(item)
-                            End If
+                        Using nameFrm As New frmPOIName
+                            For Each item In cmbAPCategorii.Items
+                                If item.ToString <> "<Toate>" And
+                                    item.ToString <> "<Nedefinit>" Then
+                                    nameFrm.cmbCategory.Items.Add(item)
+                                End If
 
-                        Next
-                        If nameFrm.ShowDialog(Me) = DialogResult.OK Then
-                            tmpNewName = nameFrm.txtName.Text
-                            tmpCat = nameFrm.cmbCategory.Text
-                        Else
-                            ' Either answer leaves the method. Yes discards the polygon, and No
-                            ' returns to editing with the polygon kept.
-                            If MessageBox.Show("Doriti sa renuntati la crearea PDI-ului?" & ControlChars.NewLine &
-                                           "Apasati ""No"" pentru a continua editarea.",
-                                           "Renuntare editare PDI", MessageBoxButtons.YesNo, MessageBoxIcon.Question,
-                                           MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
-                                RemovePOIPoly(PoligonToEdit)
-                                PoligonToEdit = Nothing
-                                bolEditPOIPolyMode = False
+                            Next
+                            If nameFrm.ShowDialog(Me) = DialogResult.OK Then
+                                tmpNewName = nameFrm.txtName.Text
+                                tmpCat = nameFrm.cmbCategory.Text
+                            Else
+                                ' Either answer leaves the method. Yes discards the polygon, and No
+                                ' returns to editing with the polygon kept.
+                                If MessageBox.Show("Doriti sa renuntati la crearea PDI-ului?" & ControlChars.NewLine &
+                                               "Apasati ""No"" pentru a continua editarea.",
+                                               "Renuntare editare PDI", MessageBoxButtons.YesNo, MessageBoxIcon.Question,
+                                               MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
+                                    RemovePOIPoly(PoligonToEdit)
+                                    PoligonToEdit = Nothing
+                                    bolEditPOIPolyMode = False
+                                End If
+                                Exit Sub
                             End If
-                            Exit Sub
-                        End If
+                        End Using
 
                         If String.IsNullOrEmpty(tmpNewName) Then
                             errMsg = "Numele este invalid."

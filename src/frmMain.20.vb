@@ -416,22 +416,23 @@ Partial Public Class frmMain
             ' category, leaves without sending anything.
             Do
                 ok = True
-                Dim nameFrm As New frmPOIName()
-                For Each itm In cmbAPCategorii.Items
-                    ' These pseudo-entries are filters, not real categories, so they are not
-                    ' offered.
-                    If itm.ToString <> "<Toate>" And itm.ToString <> "<Nedefinit>" Then
-                        nameFrm.cmbCategory.Items.Add(itm)
+                Using nameFrm As New frmPOIName()
+                    For Each itm In cmbAPCategorii.Items
+                        ' These pseudo-entries are filters, not real categories, so they are not
+                        ' offered.
+                        If itm.ToString <> "<Toate>" And itm.ToString <> "<Nedefinit>" Then
+                            nameFrm.cmbCategory.Items.Add(itm)
+                        End If
+                    Next
+                    nameFrm.txtName.Text = OrgName
+                    nameFrm.cmbCategory.SelectedItem = OrgCat
+                    If nameFrm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        CName = nameFrm.txtName.Text
+                        CCat = nameFrm.cmbCategory.Text
+                    Else
+                        Exit Sub
                     End If
-                Next
-                nameFrm.txtName.Text = OrgName
-                nameFrm.cmbCategory.SelectedItem = OrgCat
-                If nameFrm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    CName = nameFrm.txtName.Text
-                    CCat = nameFrm.cmbCategory.Text
-                Else
-                    Exit Sub
-                End If
+                End Using
 
                 If String.IsNullOrEmpty(CName) Then
                     ErrHnd = "Numele este invalid."

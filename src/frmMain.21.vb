@@ -233,13 +233,14 @@ Partial Public Class frmMain
             ' cancels.
             Do
                 Succes = True
-                Dim DriverForm As New frmDriver()
-                If DriverForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    DriveName = DriverForm.txtName.Text
-                    DriveId = DriverForm.txtId.Text
-                Else
-                    Exit Sub
-                End If
+                Using DriverForm As New frmDriver()
+                    If DriverForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        DriveName = DriverForm.txtName.Text
+                        DriveId = DriverForm.txtId.Text
+                    Else
+                        Exit Sub
+                    End If
+                End Using
                 Dim TestId As Integer
                 If String.IsNullOrEmpty(DriveName) OrElse String.IsNullOrEmpty(DriveId) Then
                     Message = "Numele este invalid."

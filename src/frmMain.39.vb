@@ -580,12 +580,13 @@ Partial Public Class frmMain
             dtpAEDataExp.Value = Now
             Do
                 verif = True
-                Dim inputBox As New frmInputBox("Introduceti numele documentului (max. 45 car.)." & vbNewLine & "Dupa care setati data expirarii.", "Nume Document", "Nume Document")
-                If inputBox.ShowDialog(Me) = DialogResult.OK Then
-                    newdocname = inputBox.txtInputText.Text
-                Else
-                    Exit Sub
-                End If
+                Using inputBox As New frmInputBox("Introduceti numele documentului (max. 45 car.)." & vbNewLine & "Dupa care setati data expirarii.", "Nume Document", "Nume Document")
+                    If inputBox.ShowDialog(Me) = DialogResult.OK Then
+                        newdocname = inputBox.txtInputText.Text
+                    Else
+                        Exit Sub
+                    End If
+                End Using
                 If String.IsNullOrEmpty(newdocname) Then
                     errorMsg = "Numele este invalid."
                     verif = False

@@ -293,10 +293,11 @@ Partial Public Class frmMain
 
     Private Sub btnAEAddEv_Click(sender As Object, e As EventArgs) Handles btnAEAddEv.Click
         Try
-            Dim inputBox As New frmInputBox("Introduceti numele evenimentului (max. 45 car.)." & vbNewLine & "Dupa care setati km scadenti si intervalul.", "Nume Eveniment", "Nume Eveniment")
-            If inputBox.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
             Dim Ev As EvScadente
-            Ev.Eveniment = inputBox.txtInputText.Text
+            Using inputBox As New frmInputBox("Introduceti numele evenimentului (max. 45 car.)." & vbNewLine & "Dupa care setati km scadenti si intervalul.", "Nume Eveniment", "Nume Eveniment")
+                If inputBox.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+                Ev.Eveniment = inputBox.txtInputText.Text
+            End Using
             If String.IsNullOrEmpty(Ev.Eveniment) OrElse Ev.Eveniment.Length > 45 OrElse ForbidChar(Ev.Eveniment) OrElse clbAEEvScadente.Items.Contains(Ev.Eveniment) Then
                 MessageBox.Show("Numele este invalid.", "Eroare", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
@@ -431,66 +432,72 @@ Partial Public Class frmMain
                 added = True
             End If
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub tsmiTempWebLink1_Click(sender As Object, e As EventArgs) Handles tsmiTempWebLink1.Click
         Dim termName As String = MyTerminalsList.Item(tmpMarkerTerminalClick.IdTerminal).Name
-        Dim frm As New frmWebLinkTemp(tsmiTempWebLink1.Text.Replace("Adauga la ", ""), termName)
-        If frm.ShowDialog(Me) = DialogResult.OK Then
-            Dim tokenText As String = frm.txtToken.Text
-            Dim descriere As String = frm.txtDescriere.Text
-            Dim dateTo As Date = frm.dtpDateTo.Value
-            Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
-            SendMessage("SQL|" + sqlCmd + "`~")
-        End If
+        Using frm As New frmWebLinkTemp(tsmiTempWebLink1.Text.Replace("Adauga la ", ""), termName)
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                Dim tokenText As String = frm.txtToken.Text
+                Dim descriere As String = frm.txtDescriere.Text
+                Dim dateTo As Date = frm.dtpDateTo.Value
+                Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
+                SendMessage("SQL|" + sqlCmd + "`~")
+            End If
+        End Using
     End Sub
 
     Private Sub tsmiTempWebLink2_Click(sender As Object, e As EventArgs) Handles tsmiTempWebLink2.Click
         Dim termName As String = MyTerminalsList.Item(tmpMarkerTerminalClick.IdTerminal).Name
-        Dim frm As New frmWebLinkTemp(tsmiTempWebLink2.Text.Replace("Adauga la ", ""), termName)
-        If frm.ShowDialog(Me) = DialogResult.OK Then
-            Dim tokenText As String = frm.txtToken.Text
-            Dim descriere As String = frm.txtDescriere.Text
-            Dim dateTo As Date = frm.dtpDateTo.Value
-            Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
-            SendMessage("SQL|" + sqlCmd + "`~")
-        End If
+        Using frm As New frmWebLinkTemp(tsmiTempWebLink2.Text.Replace("Adauga la ", ""), termName)
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                Dim tokenText As String = frm.txtToken.Text
+                Dim descriere As String = frm.txtDescriere.Text
+                Dim dateTo As Date = frm.dtpDateTo.Value
+                Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
+                SendMessage("SQL|" + sqlCmd + "`~")
+            End If
+        End Using
     End Sub
 
     Private Sub tsmiTempWebLink3_Click(sender As Object, e As EventArgs) Handles tsmiTempWebLink3.Click
         Dim termName As String = MyTerminalsList.Item(tmpMarkerTerminalClick.IdTerminal).Name
-        Dim frm As New frmWebLinkTemp(tsmiTempWebLink3.Text.Replace("Adauga la ", ""), termName)
-        If frm.ShowDialog(Me) = DialogResult.OK Then
-            Dim tokenText As String = frm.txtToken.Text
-            Dim descriere As String = frm.txtDescriere.Text
-            Dim dateTo As Date = frm.dtpDateTo.Value
-            Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
-            SendMessage("SQL|" + sqlCmd + "`~")
-        End If
+        Using frm As New frmWebLinkTemp(tsmiTempWebLink3.Text.Replace("Adauga la ", ""), termName)
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                Dim tokenText As String = frm.txtToken.Text
+                Dim descriere As String = frm.txtDescriere.Text
+                Dim dateTo As Date = frm.dtpDateTo.Value
+                Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
+                SendMessage("SQL|" + sqlCmd + "`~")
+            End If
+        End Using
     End Sub
 
     Private Sub tsmiTempWebLink4_Click(sender As Object, e As EventArgs) Handles tsmiTempWebLink4.Click
         Dim termName As String = MyTerminalsList.Item(tmpMarkerTerminalClick.IdTerminal).Name
-        Dim frm As New frmWebLinkTemp(tsmiTempWebLink4.Text.Replace("Adauga la ", ""), termName)
-        If frm.ShowDialog(Me) = DialogResult.OK Then
-            Dim tokenText As String = frm.txtToken.Text
-            Dim descriere As String = frm.txtDescriere.Text
-            Dim dateTo As Date = frm.dtpDateTo.Value
-            Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
-            SendMessage("SQL|" + sqlCmd + "`~")
-        End If
+        Using frm As New frmWebLinkTemp(tsmiTempWebLink4.Text.Replace("Adauga la ", ""), termName)
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                Dim tokenText As String = frm.txtToken.Text
+                Dim descriere As String = frm.txtDescriere.Text
+                Dim dateTo As Date = frm.dtpDateTo.Value
+                Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
+                SendMessage("SQL|" + sqlCmd + "`~")
+            End If
+        End Using
     End Sub
 
     Private Sub tsmiTempWebLink5_Click(sender As Object, e As EventArgs) Handles tsmiTempWebLink5.Click
         Dim termName As String = MyTerminalsList.Item(tmpMarkerTerminalClick.IdTerminal).Name
-        Dim frm As New frmWebLinkTemp(tsmiTempWebLink5.Text.Replace("Adauga la ", ""), termName)
-        If frm.ShowDialog(Me) = DialogResult.OK Then
-            Dim tokenText As String = frm.txtToken.Text
-            Dim descriere As String = frm.txtDescriere.Text
-            Dim dateTo As Date = frm.dtpDateTo.Value
-            Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
-            SendMessage("SQL|" + sqlCmd + "`~")
-        End If
+        Using frm As New frmWebLinkTemp(tsmiTempWebLink5.Text.Replace("Adauga la ", ""), termName)
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                Dim tokenText As String = frm.txtToken.Text
+                Dim descriere As String = frm.txtDescriere.Text
+                Dim dateTo As Date = frm.dtpDateTo.Value
+                Dim sqlCmd As String = "INSERT INTO tokens (token, id_terminal, data_limit) VALUES ('" & MySqlHelper.EscapeString(tokenText) & "'," & tmpMarkerTerminalClick.IdTerminal & ",'" & dateTo.ToString("yyyy-MM-dd") & "');"
+                SendMessage("SQL|" + sqlCmd + "`~")
+            End If
+        End Using
     End Sub
 
     Private Sub tsmiSuspendTerm_Click(sender As Object, e As EventArgs) Handles tsmiSuspendTerm.Click
@@ -535,16 +542,17 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub tsmiAddUITCode_Click(sender As Object, e As EventArgs) Handles tsmiAddUITCode.Click
         Dim mDevice As TerminalInfoCL = MyTerminalsList.Item(tmpMarkerTerminalClick.IdTerminal)
-        Dim frm As New frmUITCodes
-        frm.txtCUI.Text = mDevice.CUI
-        If frm.ShowDialog(Me) <> DialogResult.OK OrElse ForbidChar(frm.txtUITCodes.Text & frm.txtCUI.Text) Then Exit Sub
-        Dim Coduri As String = frm.txtUITCodes.Text.Replace(" ", "")
-        If mDevice.CoduriUIT IsNot Nothing Then Coduri = String.Join(";", mDevice.CoduriUIT) & ";" & Coduri
-        mDevice.CoduriUIT = Coduri.Split(";"c)
-        mDevice.CUI = frm.txtCUI.Text.Trim
-        MyTerminalsList.Item(mDevice.Id) = mDevice
-        Dim sqlCmd As String = "UPDATE terminals SET uit_codes = '" & Coduri & "', cui = '" & mDevice.CUI & "' WHERE id = " & mDevice.Id & ";"
-        SendMessage("SQL|" + sqlCmd + "`~")
+        Using frm As New frmUITCodes
+            frm.txtCUI.Text = mDevice.CUI
+            If frm.ShowDialog(Me) <> DialogResult.OK OrElse ForbidChar(frm.txtUITCodes.Text & frm.txtCUI.Text) Then Exit Sub
+            Dim Coduri As String = frm.txtUITCodes.Text.Replace(" ", "")
+            If mDevice.CoduriUIT IsNot Nothing Then Coduri = String.Join(";", mDevice.CoduriUIT) & ";" & Coduri
+            mDevice.CoduriUIT = Coduri.Split(";"c)
+            mDevice.CUI = frm.txtCUI.Text.Trim
+            MyTerminalsList.Item(mDevice.Id) = mDevice
+            Dim sqlCmd As String = "UPDATE terminals SET uit_codes = '" & Coduri & "', cui = '" & mDevice.CUI & "' WHERE id = " & mDevice.Id & ";"
+            SendMessage("SQL|" + sqlCmd + "`~")
+        End Using
     End Sub
 
 #End Region

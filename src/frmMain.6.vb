@@ -491,8 +491,9 @@ Partial Public Class frmMain
             'what is new
             If IsOlderVersion(Version) Then ShowWhatIsNew = True
             If ShowWhatIsNew Then
-                Dim frmWhatIsNew As New frmNewFeatures
-                frmWhatIsNew.ShowDialog()
+                Using frmWhatIsNew As New frmNewFeatures
+                    frmWhatIsNew.ShowDialog()
+                End Using
                 ShowWhatIsNew = False
             End If
             'autoupdate on monday

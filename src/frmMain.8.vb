@@ -47,18 +47,19 @@ Partial Public Class frmMain
                 tmpPrompt = "Introduceti textul pentru cautare."
                 tmpTitle = "Cautare terminal"
             End If
-            Dim MyFrmInputBox As New frmInputBox(tmpPrompt, tmpTitle, LastTermSearch)
-            MyFrmInputBox.txtInputText.AutoCompleteCustomSource = AutoCompleteTerminals
-            MyFrmInputBox.txtInputText.AutoCompleteSource = AutoCompleteSource.CustomSource
-            MyFrmInputBox.txtInputText.AutoCompleteMode = AutoCompleteMode.SuggestAppend
+            Using MyFrmInputBox As New frmInputBox(tmpPrompt, tmpTitle, LastTermSearch)
+                MyFrmInputBox.txtInputText.AutoCompleteCustomSource = AutoCompleteTerminals
+                MyFrmInputBox.txtInputText.AutoCompleteSource = AutoCompleteSource.CustomSource
+                MyFrmInputBox.txtInputText.AutoCompleteMode = AutoCompleteMode.SuggestAppend
 
-            If MyFrmInputBox.ShowDialog(Me) = DialogResult.OK Then
-                ' Input is lower-cased once, and every name comparison below lower-cases the name,
-                ' so matching ignores case.
-                tmpText = LCase(MyFrmInputBox.txtInputText.Text)
-            Else
-                Exit Sub
-            End If
+                If MyFrmInputBox.ShowDialog(Me) = DialogResult.OK Then
+                    ' Input is lower-cased once, and every name comparison below lower-cases the name,
+                    ' so matching ignores case.
+                    tmpText = LCase(MyFrmInputBox.txtInputText.Text)
+                Else
+                    Exit Sub
+                End If
+            End Using
             ' Every confirmed entry, an IMEI too, joins the suggestions for later searches.
             AutoCompleteTerminals.Add(tmpText)
 

@@ -46,7 +46,9 @@ Partial Public Class frmMain
                         If frmPoiP.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                             strName = frmPoiP.txtName.Text
                             strCat = frmPoiP.cmbCategory.Text
+                            frmPoiP.Dispose()
                         Else
+                            frmPoiP.Dispose()
                             POICircleOverlay.Markers.Remove(NewPOICircle)
                             NewPOICircle = Nothing
                             Exit Do
@@ -272,13 +274,14 @@ Partial Public Class frmMain
                                     Dim strText As String = "Introduceti minutele de pauza"
                                     Dim strTitle As String = "Pauza"
 
-                                    Dim newInputBox As frmInputBox = New frmInputBox(strText, strTitle, CStr(TimeToAdd))
-                                    If newInputBox.ShowDialog(Me) = DialogResult.OK Then
-                                        tmpBool = Single.TryParse(newInputBox.txtInputText.Text, TimeToAdd)
-                                    Else
-                                        isPause = False
-                                        Exit Do
-                                    End If
+                                    Using newInputBox As frmInputBox = New frmInputBox(strText, strTitle, CStr(TimeToAdd))
+                                        If newInputBox.ShowDialog(Me) = DialogResult.OK Then
+                                            tmpBool = Single.TryParse(newInputBox.txtInputText.Text, TimeToAdd)
+                                        Else
+                                            isPause = False
+                                            Exit Do
+                                        End If
+                                    End Using
                                 Loop While Not tmpBool
                             End If
                             If isPause Then

@@ -242,6 +242,7 @@ Partial Public Class frmReports
                     Exit Sub
                 Else
                     frmSQL.btnExecuta_Click(Nothing, Nothing)
+                    frmSQL.Dispose()
                     frmSQL = Nothing
                     MutareCopiereStr = IIf(MutareCopiere, "mutata", "copiata")
 

@@ -396,6 +396,7 @@ Partial Public Class frmReports
                 Dim frmSQLCMD As New frmSQLCommnads
                 frmSQLCMD.txtSQLCmd.Text = SQLQuery
                 frmSQLCMD.btnExecuta_Click(Nothing, Nothing)
+                frmSQLCMD.Dispose()
                 frmMain.SQLRefresh = True
             End If
 

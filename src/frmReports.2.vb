@@ -43,6 +43,7 @@ Partial Public Class frmReports
                     SQLCmds.Show()
                 Else
                     SQLCmds.btnExecuta_Click(Nothing, Nothing)
+                    SQLCmds.Dispose()
                     SQLCmds = Nothing
                 End If
             End If

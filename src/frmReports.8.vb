@@ -285,6 +285,7 @@ Partial Public Class frmReports
                     frmCMDsql.Show()
                 Else
                     frmCMDsql.btnExecuta_Click(Nothing, Nothing)
+                    frmCMDsql.Dispose()
                     frmCMDsql = Nothing
                     MessageBox.Show("Datele au fost stearse." & vbCrLf & "Verificati corectitudinea rapoartelor.", "Verificati Rapoartele", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If

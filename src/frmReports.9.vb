@@ -260,7 +260,7 @@ Partial Public Class frmReports
             frmMain.ScrieMySQLCMD(SQLCommands)
             ' Everything after Else runs only when review is off: the statement executes
             ' immediately and a confirmation follows.
-            If frmMain.ShowSQLCmd = True Then sqlCmnd.Show() Else sqlCmnd.btnExecuta_Click(Nothing, Nothing) : sqlCmnd = Nothing : MessageBox.Show("Cursa a fost stearsa." & ControlChars.NewLine & "Verificati corectitudinea rapoartelor", "Verificati Rapoartele", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If frmMain.ShowSQLCmd = True Then sqlCmnd.Show() Else sqlCmnd.btnExecuta_Click(Nothing, Nothing) : sqlCmnd.Dispose() : sqlCmnd = Nothing : MessageBox.Show("Cursa a fost stearsa." & ControlChars.NewLine & "Verificati corectitudinea rapoartelor", "Verificati Rapoartele", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             frmMain.SendError("tsmiStergeCursa_Click", ex)
         End Try
