@@ -14,7 +14,7 @@ Public Class ChartTests
         f.CommonIOArray = {}
         GetType(frmMain).GetField("_BackWork", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, New BackgroundWorker With {.WorkerReportsProgress = True})
         GetType(frmMain).GetField("ReportsRecords", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, recs)
-        args.Terminal = New TerminalInfoCL With {.Id = 1, .Name = "B 01 GPS"}
+        If args.Terminal.Id = 0 Then args.Terminal = New TerminalInfoCL With {.Id = 1, .Name = "B 01 GPS"}
         Return CType(GetType(frmMain).GetMethod(report, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
             {args, New BackgroundWorker, New DoWorkEventArgs(Nothing)}), frmChart)
     End Function
@@ -55,6 +55,22 @@ Public Class ChartTests
         Dim pts = fc.Chart.Series(0).Points
         Assert.Equal({"0-10", "11-20", "21-30", "31-40", "41-50", "51-60", "61-70", "71-80", "81-90"}, pts.Select(Function(p) p.AxisLabel))
         Assert.Equal({(0.75).ToString("P"), (0.25).ToString("P")}, {pts(0).Label, pts(8).Label})
+        fc.Dispose()
+        ' Equal speeds make one bar.
+        fc = MakeSpeedReport(recs.Take(3).ToArray, New ArgsForReport With {.Grupat = True})
+        Assert.Equal({"0-10"}, fc.Chart.Series(0).Points.Select(Function(p) p.AxisLabel))
+        fc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Driving_style_chart_counts_only_records_with_the_engine_on_as_shares_of_all_records()
+        ' IO 1 is the engine: the stopped record's 0 is left out, 13 and 19 share one bar.
+        Dim recs = {0, 13, 19}.Select(Function(v, i) New AVLRecord With {.DateTime = New Date(2024, 3, 4, 8, i, 0),
+            .IoElem = {New IOElement With {.Id = 1, .Value = Math.Sign(v)}, New IOElement With {.Id = 66, .Value = v}}}).ToArray
+        Dim fc = MakeSpeedReport(recs, New ArgsForReport With {.Terminal = New TerminalInfoCL With {.Id = 1, .EngineRun = 1, .IOStilC = {66}}}, "MakeDStyleReport")
+        Dim pts = fc.Chart.Series(0).Points
+        Assert.Equal({"10-20"}, pts.Select(Function(p) p.AxisLabel))
+        Assert.Equal((2 / 3).ToString("P"), pts(0).Label)
         fc.Dispose()
     End Sub
 

@@ -3,6 +3,8 @@ Public Class DataTests
     Public Sub AVLRecord_IO_values_read_replace_and_append()
         Dim r As New AVLRecord
         Assert.Equal(0, r.GetIOValue(1))
+        r.SetIOValue(9, 5)
+        Assert.Equal(5, r.GetIOValue(9))
         r.IoElem = {New IOElement With {.Id = 1, .Value = 1}, New IOElement With {.Id = 145, .Value = 300}}
         Dim old = r.IoElem
         r.SetIOValue(145, 250)

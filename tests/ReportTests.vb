@@ -127,4 +127,16 @@ Public Class ReportTests
         Assert.True(CBool(m.Invoke(NewMain(), New Object() {199US, g})))
         Assert.False(CBool(m.Invoke(NewMain(), New Object() {9US, g})))
     End Sub
+
+    <Fact>
+    Public Sub Raw_data_position_fix_across_midnight_queues_the_previous_latitude_and_longitude_in_their_columns()
+        Using r As New frmReports With {.Terminal = Vehicle()}
+            r.dgvRep.Columns.Add("Date", "Data") : r.dgvRep.Columns.Add("Lat", "Lat") : r.dgvRep.Columns.Add("Lon", "Lon")
+            r.dgvRep.Rows.Add("Data", "Lat", "Lon")
+            r.dgvRep.Rows.Add("2024-03-04 23:59:30", "44.1", "26.2")
+            r.dgvRep.Rows.Add("2024-03-05 00:00:10", "0", "0")
+            GetType(frmReports).GetMethod("tsmiNormalizarePozitii24_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r, {Nothing, EventArgs.Empty})
+            Assert.Contains("`lat`=44.1, `lon`=26.2 ", GetType(frmReports).GetField("sbSQLCommands", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(r).ToString)
+        End Using
+    End Sub
 End Class

@@ -72,6 +72,23 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub Suspending_a_terminal_archives_all_its_records_before_its_table_is_dropped()
+        Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
+        GC.SuppressFinalize(f)
+        GetType(frmMain).GetField("tmpMarkerTerminalClick", Flags).SetValue(f, New MarkerTerminal(New GMap.NET.PointLatLng, GMap.NET.WindowsForms.Markers.GMarkerGoogleType.red, 98))
+        GetType(frmMain).GetMethod("tsmiSuspendTerm_Click", Flags).Invoke(f, {Nothing, EventArgs.Empty})
+        Using sql = Application.OpenForms.OfType(Of frmSQLCommnads).Last, cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=gfm;Uid=db_user;Pwd=YOUR_DB_PASSWORD;SSL Mode=None")
+            cn.Open()
+            Call New MySqlCommand("DROP TABLE IF EXISTS y2025.terminal_98_data; CREATE TABLE terminal_98_data LIKE terminal_data_model; INSERT INTO terminal_98_data VALUES (UTC_TIMESTAMP(), 26.2, 44.5, 0, '1:0')", cn).ExecuteNonQuery()
+            ' Line by line, as frmSQLCommnads sends them and the server runs them.
+            For Each linie In sql.txtSQLCmd.Lines
+                Call New MySqlCommand(linie, cn).ExecuteNonQuery()
+            Next
+            Assert.Equal(1L, New MySqlCommand("SELECT COUNT(*) FROM y2025.terminal_98_data", cn).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Route_request_brings_yesterdays_records_and_draws_the_route()
         Dim f As frmMain = Conectare()
         Try

@@ -8,12 +8,12 @@ Public Class UpdateTests
         Dim updateDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "GPS Fleet Monitor")
         Directory.CreateDirectory(updateDir)
         Try
-            File.WriteAllText(Path.Combine(srv, "update.upd"), "9.0.0.0~nou.txt|comun.txt" & vbCrLf & "1.0.0.0~vechi.txt|comun.txt")
+            File.WriteAllText(Path.Combine(srv, "update.upd"), "10.0.0.0~nou.txt|comun.txt" & vbCrLf & "1.0.0.0~vechi.txt|comun.txt")
             For Each f In {"nou.txt", "comun.txt", "vechi.txt", "RenFiles.exe"}
                 File.WriteAllText(Path.Combine(srv, f), f)
             Next
             Dim url As String = New Uri(srv & "/").AbsoluteUri
-            Assert.Equal("9.0.0.0", UpdateApp.LastUpdateVer(url))
+            Assert.Equal("10.0.0.0", UpdateApp.LastUpdateVer(url))
             Assert.Equal("0.00", UpdateApp.LastUpdateVer(url & "lipsa/"))
             Assert.True(UpdateApp.Update(url))
             Dim logLines() As String = File.ReadAllLines(Path.Combine(updateDir, "Update.log"))
