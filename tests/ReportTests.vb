@@ -129,14 +129,25 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub Raw_data_position_fix_across_midnight_queues_the_previous_latitude_and_longitude_in_their_columns()
+    Public Sub Raw_data_fixes_queue_the_previous_position_as_lat_and_lon_and_each_rows_own_interpolated_speed()
         Using r As New frmReports With {.Terminal = Vehicle()}
             r.dgvRep.Columns.Add("Date", "Data") : r.dgvRep.Columns.Add("Lat", "Lat") : r.dgvRep.Columns.Add("Lon", "Lon")
             r.dgvRep.Rows.Add("Data", "Lat", "Lon")
             r.dgvRep.Rows.Add("2024-03-04 23:59:30", "44.1", "26.2")
             r.dgvRep.Rows.Add("2024-03-05 00:00:10", "0", "0")
             GetType(frmReports).GetMethod("tsmiNormalizarePozitii24_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r, {Nothing, EventArgs.Empty})
-            Assert.Contains("`lat`=44.1, `lon`=26.2 ", GetType(frmReports).GetField("sbSQLCommands", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(r).ToString)
+            Dim sql = GetType(frmReports).GetField("sbSQLCommands", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Assert.Contains("`lat`=44.1, `lon`=26.2 ", sql.GetValue(r).ToString)
+
+            ' Speeds 10 and 30 selected two rows apart: the row between gets 20, each row's UPDATE its own value.
+            sql.SetValue(r, New Text.StringBuilder)
+            r.dgvRep.Columns.Add("X", "X") : r.dgvRep.Columns.Add("Speed", "Viteza")
+            r.dgvRep.Rows.Add("2024-03-05 00:01:10", "0", "0", "", "0")
+            r.dgvRep.Rows(1).Cells(4).Value = "10" : r.dgvRep.Rows(3).Cells(4).Value = "30"
+            r.dgvRep.ClearSelection()
+            r.dgvRep.Rows(1).Cells(4).Selected = True : r.dgvRep.Rows(3).Cells(4).Selected = True
+            GetType(frmReports).GetMethod("tsmiNormalizareDate_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r, {Nothing, EventArgs.Empty})
+            Assert.Equal({"10", "20", "30"}, Text.RegularExpressions.Regex.Matches(sql.GetValue(r).ToString, "`speed`=(\d+)").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
         End Using
     End Sub
 End Class
