@@ -45,7 +45,6 @@ Module SignalNormalize
 
         Dim p As Integer
         Dim Temp1 As Double
-        p = 0
         Temp1 = 10
         p = 0
         Do Until p > Fsum.Length - 1
