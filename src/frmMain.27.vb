@@ -37,7 +37,7 @@ Partial Public Class frmMain
         Try : With frmCh
                 ' Needs at least one record. An empty or Nothing ReportsRecords throws here, and
                 ' the Catch leaves the result as Nothing.
-                Dim dataFrom = DirectCast(ReportsRecords(0).DateTime.Date, DateTime)
+                Dim dataFrom = ReportsRecords(0).DateTime.Date
                 Dim crtDay As DateTime = dataFrom
                 Dim sp As Integer
                 Dim UBoundData As UInteger = CUInt(ReportsRecords.GetUpperBound(0))
