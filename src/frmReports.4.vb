@@ -257,7 +257,7 @@ Partial Public Class frmReports
                     Exit Sub
             End Select
             If dgvRep.Rows(RowIndex).Cells(kFrRep).Value IsNot Nothing Then
-                Dim p As GMap.NET.PointLatLng = CType(CType(dgvRep.Rows(RowIndex).Cells(kFrRep).Value, GMap.NET.PointLatLng), GMap.NET.PointLatLng)
+                Dim p As GMap.NET.PointLatLng = CType(dgvRep.Rows(RowIndex).Cells(kFrRep).Value, GMap.NET.PointLatLng)
                 My.Forms.frmMain.MainMap.Position = p
                 ' Zooms in only when the map is at 15 or below, so a closer zoom the user already
                 ' chose is kept.
