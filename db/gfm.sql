@@ -116,7 +116,7 @@ CREATE TABLE messages (id INT UNSIGNED NOT NULL AUTO_INCREMENT PRIMARY KEY,
   id_user INT UNSIGNED NULL,                            -- recipient; NULL = sent by a user (SMA)
   text VARCHAR(1024) NOT NULL, created DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP, read_at DATETIME NULL, read_note VARCHAR(128) NULL);
 
--- UIT transport codes, read and written directly by frmCodUIT; column order fixed by frmCodUIT.3.vb
+-- UIT transport codes, read and written directly by frmCodUIT; column order fixed by frmCodUIT.Editing.vb
 CREATE TABLE uit_codes (
   id INT UNSIGNED NOT NULL PRIMARY KEY, uit_code VARCHAR(32) NOT NULL DEFAULT '', tr_cod VARCHAR(32) NOT NULL DEFAULT '',
   tr_den VARCHAR(128) NOT NULL DEFAULT '', nr_veh VARCHAR(64) NOT NULL DEFAULT '', nr_rem1 VARCHAR(64) NOT NULL DEFAULT '',

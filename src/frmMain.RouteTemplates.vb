@@ -529,7 +529,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' One record of CTTerm at time t, with the engine on (moving) or off, in the layout the
-    ''' click-by-click route writes (frmMain.9.vb).
+    ''' click-by-click route writes (frmMain.MapMouseClick.vb).
     ''' </summary>
     Private Function CTRow(ByVal t As Date, ByVal p As PointLatLng, ByVal Speed As Integer, ByVal Dist As Integer, ByVal Bear As Integer, ByVal Motor As Boolean) As String
         Dim m As Integer = If(Motor, 1, 0)
