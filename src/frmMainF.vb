@@ -185,13 +185,6 @@ Partial Public Class frmMain
                                         ioValue = ApplyFunction(ioValue, DCode).Result
                                     End If
                                 End If
-                                ' The seed above is the raw value of record 0. When a transform
-                                ' applies, record 0's converted value replaces it so the range is
-                                ' not measured in the raw unit.
-                                If i = 0 Then
-                                    IOMin = ioValue
-                                    IOMax = ioValue
-                                End If
                             End If
                             If Not Seeded Then
                                 IOMin = ioValue
