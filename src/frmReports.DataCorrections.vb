@@ -215,7 +215,8 @@ Partial Public Class frmReports
                 ' For a ToolStripMenuItem, ToString returns its Text. The menu caption must
                 ' therefore match "Fortare Motor Oprit" exactly, and any other sender forces the
                 ' engine on.
-                If sender.ToString = "Fortare Motor Oprit" Then
+                Dim Oprit As Boolean = sender.ToString = "Fortare Motor Oprit"
+                If Oprit Then
                     dgvRep.Rows(RowIndex).Cells(StareContact).Value = 0
                     dgvRep.Rows(RowIndex).Cells(SenzorMiscare).Value = 0
                     dgvRep.Rows(RowIndex).Cells(TensiuneBaterie).Value = 13000
@@ -230,7 +231,6 @@ Partial Public Class frmReports
                 If IntrareAnalogica1 Then
                     If dgvRep.Rows(RowIndex).Cells(IntrareAnalogica1).Value IsNot Nothing Then UpdateCommand = ";" & IIf(Terminal.Tip = TerminalsType.FM, "9", "22") & ":" & dgvRep.Rows(RowIndex).Cells(IntrareAnalogica1).Value
                 End If
-                Dim Oprit As Boolean = sender.ToString = "Fortare Motor Oprit"
                 If Terminal.Tip = TerminalsType.FM Then UpdateCommandComplet = IIf(Oprit, "1:0", "1:1") & UpdateCommand & IIf(Oprit, ";66:13000;199:0;240:0", ";66:28000;199:" & dgvRep.Rows(RowIndex).Cells(OdometruVirtual).Value & ";240:1") & ";258:" & dgvRep.Rows(RowIndex).Cells(Directie).Value & ";259:" & dgvRep.Rows(RowIndex).Cells(Sateliti).Value Else UpdateCommandComplet = IIf(Oprit, "5:0", "5:1") & UpdateCommand & IIf(Oprit, ";29:13000;77:0;173:0", ";29:28000;77:" & dgvRep.Rows(RowIndex).Cells(OdometruVirtual).Value & ";173:1") & ";258:" & dgvRep.Rows(RowIndex).Cells(Directie).Value & ";259:" & dgvRep.Rows(RowIndex).Cells(Sateliti).Value
 
                 ' Statements are emitted once per selected cell. Two selected cells in one row
