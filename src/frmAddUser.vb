@@ -43,9 +43,7 @@ Public Class frmAddUser
         Try
             ' Every keypress clears the confirmation and disables OK, so a changed password has
             ' to be typed again.
-            If Not TextChg Then
-                TextChg = True
-            End If
+            TextChg = True
             btnOk.Enabled = False
             mtxRePassword.Text = String.Empty
             If Char.IsControl(e.KeyChar) And Asc(e.KeyChar) <> 8 Then e.Handled = True : Exit Sub
