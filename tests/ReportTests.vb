@@ -6,7 +6,7 @@ Imports GMap.NET.WindowsForms
 ' The rules the reports rest on, through frmMain's own report functions. They read only fields, so
 ' the form is used without running its constructor (no window, no controls).
 Public Class ReportTests
-    Private Shared Function NewMain() As frmMain
+    Friend Shared Function NewMain() As frmMain
         Dim f As frmMain = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
         GC.SuppressFinalize(f)
         Return f

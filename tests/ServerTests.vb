@@ -73,8 +73,7 @@ Public Class ServerTests
 
     <Fact>
     Public Sub Suspending_a_terminal_archives_all_its_records_before_its_table_is_dropped()
-        Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
-        GC.SuppressFinalize(f)
+        Dim f = ReportTests.NewMain()
         GetType(frmMain).GetField("tmpMarkerTerminalClick", Flags).SetValue(f, New MarkerTerminal(New GMap.NET.PointLatLng, GMap.NET.WindowsForms.Markers.GMarkerGoogleType.red, 98))
         GetType(frmMain).GetMethod("tsmiSuspendTerm_Click", Flags).Invoke(f, {Nothing, EventArgs.Empty})
         Using sql = Application.OpenForms.OfType(Of frmSQLCommnads).Last, cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=gfm;Uid=db_user;Pwd=YOUR_DB_PASSWORD;SSL Mode=None")
