@@ -66,6 +66,10 @@ Public Class ServerTests
                 Call New MySqlCommand("REPLACE INTO terminal_2_data VALUES (UTC_TIMESTAMP(), 26.2, 44.5, 77, '1:1;66:28000;199:900;240:1;258:90;259:9')", cn).ExecuteNonQuery()
             End Using
             Assert.True(Asteapta(Function() Ultime(f).Any(Function(r) r.IdTerminal = 2 AndAlso r.AVLRec.Speed = 77)), "no AVL push")
+            ' Logged out, Ctrl+F12 on the main form gives no super admin rights.
+            GetType(frmMain).GetMethod("Logout", Flags).Invoke(f, {False})
+            GetType(frmMain).GetMethod("frmMain_KeyDown", Flags).Invoke(f, {f, New KeyEventArgs(Keys.Control Or Keys.F12)})
+            Assert.False(f.IsSuperAdmin)
         Finally
             Deconectare(f)
         End Try
