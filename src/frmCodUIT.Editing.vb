@@ -269,6 +269,7 @@ Partial Public Class frmCodUIT
 
         ' Adding the row raises RowChanged with Action Add, which issues the INSERT.
         dt.Rows.Add(dr)
+        If dr.HasErrors Then dt.Rows.Remove(dr) : Throw New DataException(dr.RowError)
 
         'Show
         dgvUIT.CurrentCell = dgvUIT.Rows(dgvUIT.RowCount - 1).Cells(2)
@@ -348,6 +349,10 @@ Partial Public Class frmCodUIT
             End If
         Catch ex As Exception
             frmMain.SendError("dt_RowChanged", ex)
+            ' A failed command leaves the shared connection open; a failed INSERT also marks its
+            ' row, so SaveAdd takes it out again and the form stays in add mode.
+            If DBCon.State <> System.Data.ConnectionState.Closed Then DBCon.Close()
+            If e.Action = DataRowAction.Add Then e.Row.RowError = ex.Message
         End Try
     End Sub
     Private Sub dt_RowDeleting(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles dt.RowDeleting
@@ -368,6 +373,10 @@ Partial Public Class frmCodUIT
             End If
         Catch ex As Exception
             frmMain.SendError("dt_RowDeleting", ex)
+            ' A failed DELETE closes the connection, ends the Stergere state and keeps the row.
+            If DBCon.State <> System.Data.ConnectionState.Closed Then DBCon.Close()
+            statusUI = StareUI.Normal
+            Throw
         End Try
     End Sub
 

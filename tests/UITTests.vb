@@ -107,4 +107,39 @@ Public Class UITTests
         Assert.Equal(26.1024, m.MainMap.Position.Lng, 4)
         Assert.Equal("DescUITPosCtrl", m.markerChoseUITLoc.Tag)
     End Sub
+
+    ' Against the MariaDB of .ci/run: with the connection lost, a new code is not listed and the form stays in add
+    ' mode; a deletion keeps its row and leaves the buttons working.
+    <Fact>
+    Public Sub Saving_or_deleting_without_the_database_keeps_the_list_as_stored_and_the_form_usable()
+        Dim m As frmMain = GPS_Fleet_Monitor.My.MyProject.Forms.frmMain
+        m.cmbOLoginServer.Text = "127.0.0.1" : m.User = "admin"
+        If m.POICircleOverlay Is Nothing Then m.POICircleOverlay = New GMapOverlay("POICircle")
+        If m.POIPolyOverlay Is Nothing Then m.POIPolyOverlay = New GMapOverlay("POIPoly")
+        Dim f As New frmCodUIT
+        Dim stare = Function() GetType(frmCodUIT).GetField("statusUI", Flags).GetValue(f)
+        m.MyTerminalsList.Add(7, 7, "B-07", TerminalsType.FM, 1, Nothing, "G", "", "", 0, 0, 0, 0, 1, 0, 1, 0, 1, 0, 0, 1, 1, 0, 0, 0, Nothing, False, "", 0, Nothing, "")
+        Try
+            f.cmbNrVeh.Items.Add("B-07")
+            f.Show()
+            Assert.Equal(1, f.dgvUIT.RowCount)
+            GetType(frmCodUIT).GetField("DBCon", Flags).SetValue(f, New MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=1;SSL Mode=None"))
+            f.btnAdd.PerformClick()
+            f.cmbNrVeh.SelectedIndex = 0 : f.cmbTipInc.SelectedIndex = 0 : f.cmbTipDesc.SelectedIndex = 0
+            f.txtCodUIT.Text = "8A1B2C3D4E5F6G7J" : f.txtCUITransportator.Text = "RO1234"
+            Assert.True(f.btnAdd.Enabled)
+            f.btnAdd.PerformClick()
+            Assert.Equal(1, f.dgvUIT.RowCount)
+            Assert.Equal(frmCodUIT.StareUI.Adauga, stare())
+            f.btnDelete.PerformClick()
+            ' The deletion as btnDelete_Click makes it once the question is answered Yes.
+            GetType(frmCodUIT).GetField("statusUI", Flags).SetValue(f, frmCodUIT.StareUI.Stergere)
+            Assert.ThrowsAny(Of Exception)(Sub() CType(f.dgvUIT.Rows(0).DataBoundItem, Data.DataRowView).Row.Delete())
+            Assert.Equal(1, f.dgvUIT.RowCount)
+            Assert.Equal(frmCodUIT.StareUI.Normal, stare())
+        Finally
+            f.Dispose()
+            m.MyTerminalsList.Remove(7UI)
+        End Try
+    End Sub
 End Class
