@@ -17,9 +17,8 @@ Partial Public Class frmMain
     Public Sub MemSetting(Line As String)
         Try
             ' Only spaces at the ends of the whole line are trimmed, so "Zoom = 5" gives the key
-            ' "Zoom " and matches no case. Splitting on every "=" means a value keeps only the
-            ' text before a second "=".
-            Dim linieimp As String() = Line.Trim(" "c).Split("="c)
+            ' "Zoom " and matches no case. Only the first "=" splits, so a value keeps any later "=".
+            Dim linieimp As String() = Line.Trim(" "c).Split({"="c}, 2)
             Dim val As String
             Dim sval As Byte
             Dim sbval As SByte
@@ -95,13 +94,13 @@ Partial Public Class frmMain
                         MinZoom = sval
                     End If
                 Case "MapLon"
-                    ' Single.TryParse uses the current culture, so "45.5" fails where the decimal
-                    ' separator is a comma, and the coordinate stays unchanged.
-                    If Single.TryParse(linieimp(1), fval) Then
+                    ' Parsed in the current culture without group separators, so "45.5" fails where
+                    ' the decimal separator is a comma, and the coordinate stays unchanged.
+                    If Single.TryParse(linieimp(1), Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, fval) Then
                         MapLon = fval
                     End If
                 Case "MapLat"
-                    If Single.TryParse(linieimp(1), fval) Then
+                    If Single.TryParse(linieimp(1), Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, fval) Then
                         MapLat = fval
                     End If
                 Case "LastSelectedMap"

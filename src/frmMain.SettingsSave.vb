@@ -62,6 +62,9 @@ Partial Public Class frmMain
 
 
             Dim filesettings As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\GPS Fleet Monitor\Config.ini"
+            ' If the port text is not a whole number from 0 to 65535, CUShort throws. The catch is
+            ' then reached before the old file is deleted, so the saved settings stay as they were.
+            Port = CUShort(txtOPort.Text)
             ' The folder is created only when the file is missing, because an existing file
             ' implies the folder already exists.
             If Not File.Exists(filesettings) Then
@@ -72,9 +75,6 @@ Partial Public Class frmMain
 
             Dim writersettings As New System.IO.StreamWriter(filesettings)
             Server = cmbOLoginServer.Text
-            ' If the port text is not a whole number from 0 to 65535, CUShort throws. The catch is
-            ' then reached after the writer has been opened, so no settings lines are written.
-            Port = CUShort(txtOPort.Text)
 
             RemeberPass = chkORemeberPass.Checked
             Autologin = chkOAutoLogin.Checked

@@ -35,8 +35,10 @@ Public Class MainTests
         If m.MainMap.MapProvider Is Nothing Then m.MainMap.MapProvider = GMap.NET.MapProviders.OpenStreetMapProvider.Instance
         OwnTests.CuFisier("Config.ini", "",
             Sub()
+                Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
                 Try
                     m.txtOPort.Text = "4321" : m.MinSpeedToIgnore = 7 : m.AutoUpdate = False : m.SavPinPos = False
+                    m.chkORemeberPass.Checked = True : m.Pass = "ion=1234"
                     m.SaveSettings()
                     m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
                     m.ReadSettings()
@@ -45,8 +47,21 @@ Public Class MainTests
                     Assert.Equal(7, CInt(m.MinSpeedToIgnore))
                     Assert.False(m.AutoUpdate)
                     Assert.False(m.SavPinPos)
+                    Assert.Equal("ion=1234", m.Pass)
+                    ' An emptied port field saves nothing and keeps the settings saved before.
+                    m.txtOPort.Text = ""
+                    m.SaveSettings()
+                    m.ReadSettings()
+                    Assert.Equal("4321", m.txtOPort.Text)
+                    ' A coordinate written with a point is refused where the decimal separator is a comma.
+                    Dim lon As Single = m.MapLon
+                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ro-RO")
+                    m.MemSetting("MapLon=26.2525")
+                    Assert.Equal(lon, m.MapLon)
                 Finally
+                    Threading.Thread.CurrentThread.CurrentCulture = cultura
                     m.txtOPort.Text = "1501" : m.Port = 1501 : m.MinSpeedToIgnore = 0 : m.AutoUpdate = True : m.SavPinPos = True
+                    m.chkORemeberPass.Checked = False : m.Pass = String.Empty
                 End Try
             End Sub)
     End Sub
