@@ -263,7 +263,7 @@ Partial Public Class frmMain
                 txtAEKmScadent.Enabled = True
                 cmbAEKmInterval.Enabled = True
                 For Each ev As EvScadente In EvScad
-                    If ev.Eveniment = clbAEEvScadente.SelectedItem Then
+                    If ev.idTerm = MyTerminalsList.Item(lstAETerminals.SelectedItem).Id AndAlso ev.Eveniment = clbAEEvScadente.SelectedItem Then
                         txtAEKmScadent.Text = CStr(ev.KmExpira)
                         cmbAEKmInterval.Text = CStr(ev.Interval)
                     End If

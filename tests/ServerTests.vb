@@ -107,4 +107,23 @@ Public Class ServerTests
             Deconectare(f)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Due_events_show_the_km_and_interval_of_the_selected_terminals_event()
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=gfm;Uid=db_user;Pwd=YOUR_DB_PASSWORD;SSL Mode=None")
+            cn.Open()
+            Call New MySqlCommand("UPDATE terminals SET odometru = 199 WHERE id IN (1, 2); REPLACE INTO scheduled_events VALUES (2, 1, 'Revizie', 777000, 20000, 1)", cn).ExecuteNonQuery()
+            Dim f As frmMain = Nothing
+            Try
+                f = Conectare()
+                f.lstAETerminals.SelectedItem = "B-01-GFM"
+                f.clbAEEvScadente.SelectedItem = "Revizie"
+                Assert.Equal("500000", f.txtAEKmScadent.Text)
+                Assert.Equal("15000", f.cmbAEKmInterval.Text)
+            Finally
+                If f IsNot Nothing Then Deconectare(f)
+                Call New MySqlCommand("UPDATE terminals SET odometru = 0 WHERE id IN (1, 2); DELETE FROM scheduled_events WHERE id_term = 2", cn).ExecuteNonQuery()
+            End Try
+        End Using
+    End Sub
 End Class
