@@ -68,7 +68,7 @@ Partial Public Class frmMain
                     POIItem.Id = Poly.Id
                     POIItem.Name = Poly.Name
                     POIItem.Category = Poly.Category
-                    POIItem.Type = POIType.Circle
+                    POIItem.Type = POIType.Polygonal
                     Return POIItem
                 End If
             Next
