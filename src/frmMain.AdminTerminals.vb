@@ -187,7 +187,7 @@ Partial Public Class frmMain
             ' Groups known only from the autocomplete source are added here, so they can be
             ' assigned though no terminal uses them yet.
             If ComboAddSectiiDN Or IsUserDeszapezire Then
-                For Index As UInteger = 0 To cmbAGGroup.AutoCompleteCustomSource.Count - 1
+                For Index As Integer = 0 To cmbAGGroup.AutoCompleteCustomSource.Count - 1
                     If Not frmGPSAdv.cmbGroup.Items.Contains(cmbAGGroup.AutoCompleteCustomSource(Index)) Then
                         frmGPSAdv.cmbGroup.Items.Add(cmbAGGroup.AutoCompleteCustomSource(Index))
                         frmGPSAdv.cmbDislocare.Items.Add(cmbAGGroup.AutoCompleteCustomSource(Index))

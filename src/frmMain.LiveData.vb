@@ -280,7 +280,7 @@ Partial Public Class frmMain
             End If
 
             If ComboAddSectiiDN Then
-                For i As UInteger = 0 To cmbAGGroup.AutoCompleteCustomSource.Count - 1
+                For i As Integer = 0 To cmbAGGroup.AutoCompleteCustomSource.Count - 1
                     If Not cmbAGGroup.Items.Contains(cmbAGGroup.AutoCompleteCustomSource(i)) Then
                         cmbAGGroup.Items.Add(cmbAGGroup.AutoCompleteCustomSource(i))
                     End If
