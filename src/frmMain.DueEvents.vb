@@ -262,12 +262,9 @@ Partial Public Class frmMain
                 btnAEDoneEv.Enabled = IsConnected
                 txtAEKmScadent.Enabled = True
                 cmbAEKmInterval.Enabled = True
-                For Each ev As EvScadente In EvScad
-                    If ev.idTerm = MyTerminalsList.Item(lstAETerminals.SelectedItem).Id AndAlso ev.Eveniment = clbAEEvScadente.SelectedItem Then
-                        txtAEKmScadent.Text = CStr(ev.KmExpira)
-                        cmbAEKmInterval.Text = CStr(ev.Interval)
-                    End If
-                Next
+                Dim ev As EvScadente = EvScad(GetEvSelIndex())
+                txtAEKmScadent.Text = CStr(ev.KmExpira)
+                cmbAEKmInterval.Text = CStr(ev.Interval)
             End If
         Catch ex As Exception
             SendError("clbAEEvScadente_SelectedIndexChanged", ex)
