@@ -237,11 +237,9 @@ Partial Public Class frmMain
                 ElseIf e.KeyCode = Keys.C Then      'CTRL+C - Switch Center Terminal
                     chkTHCenterMap.Checked = Not chkTHCenterMap.Checked
                 ElseIf e.KeyCode = Keys.F12 AndAlso IsSuperAdmin Then  'SuperAdmin tools, for a super admin of the login
-                    IsSuperAdmin = True
                     tmpSSA = True
                     UpdateLoginInterface(IsConnected)
                 ElseIf e.KeyCode = Keys.F6 AndAlso IsSuperAdmin Then  'SuperAdmin tools, for a super admin of the login
-                    IsSuperAdmin = True
                     tmpACT = True
                     UpdateLoginInterface(IsConnected)
                 ElseIf e.KeyCode = Keys.U Then
