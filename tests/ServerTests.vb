@@ -5,6 +5,7 @@ Imports MySql.Data.MySqlClient
 ' and MariaDB on 127.0.0.1:3306 loaded with db/gfm.sql (both started by .ci/run).
 Public Class ServerTests
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Const Baza As String = "Server=127.0.0.1;Port=3306;Database=gfm;Uid=db_user;Pwd=YOUR_DB_PASSWORD;SSL Mode=None"
 
     Private Shared Function Camp(f As frmMain, nume As String) As Object
         Return GetType(frmMain).GetField(nume, Flags).GetValue(f)
@@ -61,7 +62,7 @@ Public Class ServerTests
             Assert.Contains(f.CommonIOArray, Function(c) c.Id = 240)
             Assert.Contains(f.CustomIOArray, Function(c) c.IdTerm = 1 AndAlso c.Id = 9)
             Assert.Contains(CType(Camp(f, "MyUsersList"), UserAd()), Function(u) u.UserName = "admin" AndAlso u.AdminLevel = 2)
-            Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=gfm;Uid=db_user;Pwd=YOUR_DB_PASSWORD;SSL Mode=None")
+            Using cn As New MySqlConnection(Baza)
                 cn.Open()
                 Call New MySqlCommand("REPLACE INTO terminal_2_data VALUES (UTC_TIMESTAMP(), 26.2, 44.5, 77, '1:1;66:28000;199:900;240:1;258:90;259:9')", cn).ExecuteNonQuery()
             End Using
@@ -80,7 +81,7 @@ Public Class ServerTests
         Dim f = ReportTests.NewMain()
         GetType(frmMain).GetField("tmpMarkerTerminalClick", Flags).SetValue(f, New MarkerTerminal(New GMap.NET.PointLatLng, GMap.NET.WindowsForms.Markers.GMarkerGoogleType.red, 98))
         GetType(frmMain).GetMethod("tsmiSuspendTerm_Click", Flags).Invoke(f, {Nothing, EventArgs.Empty})
-        Using sql = Application.OpenForms.OfType(Of frmSQLCommnads).Last, cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=gfm;Uid=db_user;Pwd=YOUR_DB_PASSWORD;SSL Mode=None")
+        Using sql = Application.OpenForms.OfType(Of frmSQLCommnads).Last, cn As New MySqlConnection(Baza)
             cn.Open()
             Call New MySqlCommand("DROP TABLE IF EXISTS y2025.terminal_98_data; CREATE TABLE terminal_98_data LIKE terminal_data_model; INSERT INTO terminal_98_data VALUES (UTC_TIMESTAMP(), 26.2, 44.5, 0, '1:0')", cn).ExecuteNonQuery()
             ' Line by line, as frmSQLCommnads sends them and the server runs them.
@@ -110,7 +111,7 @@ Public Class ServerTests
 
     <Fact>
     Public Sub Due_events_show_the_km_and_interval_of_the_selected_terminals_event()
-        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=gfm;Uid=db_user;Pwd=YOUR_DB_PASSWORD;SSL Mode=None")
+        Using cn As New MySqlConnection(Baza)
             cn.Open()
             Call New MySqlCommand("UPDATE terminals SET odometru = 199 WHERE id IN (1, 2); REPLACE INTO scheduled_events VALUES (2, 1, 'Revizie', 777000, 20000, 1)", cn).ExecuteNonQuery()
             Dim f As frmMain = Nothing
